@@ -1,0 +1,56 @@
+Partial Class frmCashList
+    Inherits DevComponents.DotNetBar.OfficeForm
+
+    Friend WithEvents StyleManager1 As DevComponents.DotNetBar.StyleManager
+    Friend WithEvents SaveFileDialog1 As SaveFileDialog
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents Bar1 As DevComponents.DotNetBar.Bar
+    Friend WithEvents btn_mSearch As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btn_mPrint As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btn_mExcel As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btn_mSetting As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btn_mExit As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents PanelEx2 As DevComponents.DotNetBar.PanelEx
+    Friend WithEvents txt_codeName As TextBox
+    Friend WithEvents txt_code As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents LabelX4 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents GroupPanel1 As DevComponents.DotNetBar.Controls.GroupPanel
+    Friend WithEvents rb_Gubun2 As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rb_Gubun1 As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents LabelX2 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents LabelX1 As DevComponents.DotNetBar.LabelX
+    Friend WithEvents tab_List As DevComponents.DotNetBar.SuperTabControl
+    Friend WithEvents SuperTabControlPanel1 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents tab_CashControl As DevComponents.DotNetBar.SuperTabControl
+    Friend WithEvents SuperTabControlPanel3 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents spr_Cashlist1 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spr_Cashlist1_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents tab_cashlist1 As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel4 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents spr_Cashlist2 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spr_Cashlist2_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents tab_cashlist2 As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel5 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents spr_Cashlist3 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spr_Cashlist3_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents tab_CashList3 As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents tab_cash As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel2 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents tab_CardControl As DevComponents.DotNetBar.SuperTabControl
+    Friend WithEvents SuperTabControlPanel6 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents spr_Cardlist1 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spr_Cardlist1_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents tab_cardlist1 As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel8 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents spr_Cardlist3 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spr_Cardlist3_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents tab_cardlist3 As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents SuperTabControlPanel7 As DevComponents.DotNetBar.SuperTabControlPanel
+    Friend WithEvents spr_Cardlist2 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spr_Cardlist2_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents tab_cardlist2 As DevComponents.DotNetBar.SuperTabItem
+    Friend WithEvents LabelItem1 As DevComponents.DotNetBar.LabelItem
+    Friend WithEvents com_CardName As DevComponents.DotNetBar.ComboBoxItem
+    Friend WithEvents btnManualAuth As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents tab_card As DevComponents.DotNetBar.SuperTabItem
+End Class
