@@ -1,5 +1,5 @@
 Public Class frmCashARS
-    Private Sub Form_Load()
+    Private Sub Form_Load() Handles MyBase.Load
         ' The date becomes text in the current culture's format.
         Me.txt_AuthYmd.Text = Date.Now
     End Sub

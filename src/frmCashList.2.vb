@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 Imports MySql.Data.MySqlClient
-Imports cspModCommon.modCommon
-Imports cspModComSpread.modComSpread
+Imports pelnodexModCommon.modCommon
+Imports talleRio.modComSpread
 
 Partial Public Class frmCashList
     Inherits DevComponents.DotNetBar.OfficeForm
@@ -112,7 +112,7 @@ Partial Public Class frmCashList
         End If
     End Sub
 
-    Private Sub dt_pEymd_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub dt_pEymd_KeyDown(sender As Object, e As KeyEventArgs) Handles dt_pEYmd.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' This compares the displayed text, not the dates, so the order is right only when the
             ' text format sorts like the date.
@@ -134,7 +134,7 @@ Partial Public Class frmCashList
 
         ' The log table is chosen by the first four characters of cashR.Ymd, so the record must
         ' carry its year there.
-        mTable = "snlog" & Left(cashR.Ymd, 4)
+        mTable = "snlog" & Strings.Left(cashR.Ymd, 4)
         ' A missing yearly table means no batch row can exist, so return False rather than let the
         ' query fail.
         If Not TableExist(myCon, "sunap", WSREC.DBDir, mTable, False) Then

@@ -2,12 +2,11 @@ Imports VB = Microsoft.VisualBasic
 Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
-Imports System.Windows.Forms.DialogResult
 Imports FarPoint.Win
 Imports FarPoint.Win.ComplexBorders
 Imports MySql.Data.MySqlClient
 
-Imports cspModCommon.modCommon
+Imports pelnodexModCommon.modCommon
 Imports talleRio.modComSpread
 
 Partial Public Class frmCashList
@@ -30,7 +29,7 @@ Partial Public Class frmCashList
         Dim getCnt As Integer = 0
         Dim Jumin As String
 
-        Dim GetTotal As New RefArgAction(Of ListSumRecord)(AddressOf AddSums)
+        Dim GetTotal As New RefArgAction(Of ListSumRecord)(Sub(ByRef total As ListSumRecord) DayGoInsert(ListSumT, total))
 
         '-----------------------------------------------------------------------------------------------
         '   진행바 초기화

@@ -3,8 +3,8 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports System.Data.SqlClient
 Imports MySql.Data.MySqlClient
-Imports cspCardAuth
-Imports cspModCommon
+Imports pelnodexCardAuth
+Imports pelnodexModCommon
 
 Partial Public Class frmCashList
     Inherits DevComponents.DotNetBar.OfficeForm
@@ -277,7 +277,7 @@ Partial Public Class frmCashList
     '/// ==== 승인테이블 정보 ====
     '/// mh_acquirecd = 매입사코드
     '/// </remarks>
-    Private Sub MHCardRReadFromDatarow(ByVal dR As DataRow, ByRef MHCardR As cspCalculateStructure.clsCalculateStructure.MediCardRecord)
+    Private Sub MHCardRReadFromDatarow(ByVal dR As DataRow, ByRef MHCardR As pelnodexCalculateStructure.clsCalculateStructure.MediCardRecord)
         '자체환자 정보
         MHCardR.Ymd = Trim(dR.Item("sn_ymd") & "")
         MHCardR.Number = Trim(dR.Item("sn_number") & "")

@@ -4,7 +4,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win.Spread.CellType
-Imports cspCalculateStructure.clsCalculateStructure
+Imports pelnodexCalculateStructure.clsCalculateStructure
 Imports FarPoint.Win
 
 Partial Public Class frmCashList
@@ -32,7 +32,7 @@ Partial Public Class frmCashList
                 Dim _spr As FarPoint.Win.Spread.FpSpread = IIf(Flag = 1, spr_Cardlist1, spr_Cardlist2)
                 wstr = CardSql(Flag)
 
-                wtbth = cspModCommon.modCommon.My_SELECT(cspModCommon.modCommon.myCon, wstr, cspModCommon.modCommon.WSREC.DBDir)
+                wtbth = pelnodexModCommon.modCommon.My_SELECT(pelnodexModCommon.modCommon.myCon, wstr, pelnodexModCommon.modCommon.WSREC.DBDir)
 
                 ' The sheet is cleared before the empty check. An empty result then shows no rows
                 ' instead of the previous search's rows.
@@ -71,7 +71,7 @@ Partial Public Class frmCashList
                         ' Each row is decrypted with its own ca_enctype, so rows in one result may
                         ' use different schemes. The & "" turns a DBNull field into an empty
                         ' string before Trim.
-                        Dim wvalue As String = cspModCommon.modCommon.DecryptValue(Trim(Card.cardNO & ""), Trim(wtbth.Rows(i)("ca_enctype") & ""))
+                        Dim wvalue As String = pelnodexModCommon.modCommon.DecryptValue(Trim(Card.cardNO & ""), Trim(wtbth.Rows(i)("ca_enctype") & ""))
                         _spr.Sheets(0).Cells(wrow, 6).Value = wvalue
 
                         ' Only Cancel = "0" gets the 취소 button, placed in the column that CellX
@@ -79,7 +79,7 @@ Partial Public Class frmCashList
                         If Card.Cancel = "0" Then
                             Dim mButton As New ButtonCellType
                             _spr.Sheets(0).Cells(wrow, 7).Value = "승인"
-                            cspModComSpread.modComSpread.CellX(_spr.Sheets(0), wrow, "취소").CellType = mButton
+                            talleRio.modComSpread.CellX(_spr.Sheets(0), wrow, "취소").CellType = mButton
                             mButton.Text = "취소"
                         Else
                             _spr.Sheets(0).Cells(wrow, 7).Value = "취소"
@@ -123,7 +123,7 @@ Partial Public Class frmCashList
                     ' instead of 1.
                     SpreadSumInsert(2, _spr, TotalSum, wrow)
                 Else
-                    cspModCommon.modCommon.Msg("조회내역이 없습니다.!!", MessageBoxButtons.OK, 1, "")
+                    pelnodexModCommon.modCommon.Msg("조회내역이 없습니다.!!", MessageBoxButtons.OK, 1, "")
                 End If
 
             ' The CASE expressions have no ELSE, so a group with no approvals or no cancellations
@@ -160,14 +160,14 @@ Partial Public Class frmCashList
                 ' There is no ORDER BY, so MySQL does not guarantee the order of the summary rows.
                 wstr &= vbLf & "GROUP BY ca_meaibmyung, ca_ymd "
 
-                wtbth = cspModCommon.modCommon.My_SELECT(cspModCommon.modCommon.myCon, wstr, cspModCommon.modCommon.WSREC.DBDir)
+                wtbth = pelnodexModCommon.modCommon.My_SELECT(pelnodexModCommon.modCommon.myCon, wstr, pelnodexModCommon.modCommon.WSREC.DBDir)
 
                 spr_Cardlist3.Sheets(0).RowCount = 0
                 If wtbth.Rows.Count > 0 Then
                     spr_Cardlist3.Sheets(0).RowCount = wtbth.Rows.Count
                     For i As Integer = 0 To wtbth.Rows.Count - 1
                         spr_Cardlist3.Sheets(0).Cells(i, 0).Value = wtbth.Rows(i).Item("ca_meaibmyung")
-                        spr_Cardlist3.Sheets(0).Cells(i, 1).Value = cspModCommon.modCommon.Dtrim(wtbth.Rows(i).Item("ca_ymd"))
+                        spr_Cardlist3.Sheets(0).Cells(i, 1).Value = pelnodexModCommon.modCommon.Dtrim(wtbth.Rows(i).Item("ca_ymd"))
                         spr_Cardlist3.Sheets(0).Cells(i, 2).Value = wtbth.Rows(i).Item("apply_count")
                         spr_Cardlist3.Sheets(0).Cells(i, 3).Value = wtbth.Rows(i).Item("apply_amount")
                         spr_Cardlist3.Sheets(0).Cells(i, 4).Value = wtbth.Rows(i).Item("cancel_count")
@@ -189,14 +189,14 @@ Partial Public Class frmCashList
         Dim wstr As String = ""
         Dim CardSum As New ListSumRecord
         Dim wtbth As DataTable
-        Dim MH As cspCalculateStructure.clsCalculateStructure.MediCardRecord
+        Dim MH As pelnodexCalculateStructure.clsCalculateStructure.MediCardRecord
         Dim MHTotal As New ListSumRecord
 
         Dim wrow As Integer = 0
 
         wstr = MediCardSql(Flag)
 
-        wtbth = cspModCommon.modCommon.My_SELECT(cspModCommon.modCommon.myCon, wstr, cspModCommon.modCommon.WSREC.DBDir)
+        wtbth = pelnodexModCommon.modCommon.My_SELECT(pelnodexModCommon.modCommon.myCon, wstr, pelnodexModCommon.modCommon.WSREC.DBDir)
 
         Select Case Flag
             Case 1, 2
@@ -211,7 +211,7 @@ Partial Public Class frmCashList
                     _spr.Sheets(0).RowCount = wtbth.Rows.Count
                     With _spr.Sheets(0)
                         For i As Integer = 0 To wtbth.Rows.Count - 1
-                            MH = New cspCalculateStructure.clsCalculateStructure.MediCardRecord
+                            MH = New pelnodexCalculateStructure.clsCalculateStructure.MediCardRecord
                             MHCardRReadFromDatarow(wtbth.Rows(i), MH)
 
                             .Cells(wrow, 0).Value = IIf(Flag = 1, Format(Val(MH.Ymd), "0000-00-00"), MH.AcquiredCD)  '발행일자
@@ -281,7 +281,7 @@ Partial Public Class frmCashList
                             ' The & "" turns a DBNull acquirer code into an empty string before
                             ' Trim and the lookup.
                             .Cells(i, 0).Value = MediAcquireCD(Trim(wtbth.Rows(i).Item("mh_acquirecd") & ""))
-                            .Cells(i, 1).Value = cspModCommon.modCommon.Dtrim(wtbth.Rows(i).Item("mh_aprvymd"))
+                            .Cells(i, 1).Value = pelnodexModCommon.modCommon.Dtrim(wtbth.Rows(i).Item("mh_aprvymd"))
                             .Cells(i, 2).Value = wtbth.Rows(i).Item("apply_count")
                             .Cells(i, 3).Value = wtbth.Rows(i).Item("apply_amount")
                             .Cells(i, 4).Value = wtbth.Rows(i).Item("cancel_count")
@@ -478,9 +478,9 @@ Partial Public Class frmCashList
             spr_Cashlist2.SearchWithDialog("")
         End If
     End Sub
-    Private Sub spr_Cashlist3_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles spr_Cashlist2.KeyUp
+    Private Sub spr_Cashlist3_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles spr_Cashlist3.KeyUp
         If e.Control AndAlso e.KeyCode = Keys.F Then
-            spr_Cashlist2.SearchWithDialog("")
+            spr_Cashlist3.SearchWithDialog("")
         End If
     End Sub
     Private Sub spr_Cardlist1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles spr_Cardlist1.KeyUp

@@ -1,5 +1,5 @@
 Option Explicit On
-Imports cspModCommon.modCommon
+Imports pelnodexModCommon.modCommon
 Partial Public Class frmCashList
     Inherits DevComponents.DotNetBar.OfficeForm
 

@@ -1,8 +1,8 @@
 Option Explicit On
 
-Imports cspModCommon.modCommon
-Imports cspModCommon.modComSpread
-Imports cspCalculateStructure.clsCalculateStructure
+Imports pelnodexModCommon.modCommon
+Imports talleRio.modComSpread
+Imports pelnodexCalculateStructure.clsCalculateStructure
 Imports FarPoint.Win.Spread
 Partial Public Class frmCashList
     Inherits DevComponents.DotNetBar.OfficeForm
@@ -63,7 +63,7 @@ Partial Public Class frmCashList
                             ' 홈택스
                             Dim sendCodeData As String = ""
 
-                            Ret = Ref.TalleRio.NPCashAuthCancel(e.Saup, encd, e.Kumak, e.Vat, 0, Orgjumin, e.Etc3, e.AuthNum, e.Okymd, ErrCode, sendCodeData, sunjumin)
+                            Ret = CAAs.NPCashAuthCancel(e.Saup, encd, e.Kumak, e.Vat, 0, Orgjumin, e.Etc3, e.AuthNum, e.Okymd, ErrCode, sendCodeData, sunjumin)
                             If Ret = True Then
                                 Dim tmpData As String() = Split(sendCodeData, "|")
                                 kocesAuthNo = tmpData(1)

@@ -2,7 +2,7 @@ Imports pelnodexVarSetup.clsVarSetup
 Imports FarPoint.Win.Spread
 Imports pelnodexCalculateStructure.clsCalculateStructure
 Imports pelnodexModCommon.modCommon
-Imports pelnodexModComSpread.modComSpread
+Imports talleRio.modComSpread
 Imports MySql.Data.MySqlClient
 
 Partial Public Class frmCashList
@@ -74,6 +74,18 @@ Partial Public Class frmCashList
 		Dim AuthMoney As Double
 		Dim CancelMoney As Double
 	End Structure
+
+	Private Delegate Sub RefArgAction(Of T)(ByRef arg As T)
+
+	''' <summary>
+	''' Adds a day's sums into the running total.
+	''' </summary>
+	Private Sub DayGoInsert(ByVal daySum As ListSumRecord, ByRef total As ListSumRecord)
+		total.AuthCnt += daySum.AuthCnt
+		total.CancelCnt += daySum.CancelCnt
+		total.AuthMoney += daySum.AuthMoney
+		total.CancelMoney += daySum.CancelMoney
+	End Sub
 
 
 	''' <summary>
@@ -285,7 +297,7 @@ Partial Public Class frmCashList
 
 			' Payments are kept in one table per year, named "sn" plus the first four characters
 			' of the payment date.
-			sTable = "sn" & Left(CellX(ss, e.Row, "수납일자").Value, 4)
+			sTable = "sn" & Strings.Left(CellX(ss, e.Row, "수납일자").Value, 4)
 			sChart = CellX(ss, e.Row, "차트번호").Value
 			sYmd = CellX(ss, e.Row, "수납일자").Value
 			sNumber = CellX(ss, e.Row, "영수번호").Value
@@ -397,10 +409,10 @@ Partial Public Class frmCashList
 	''' </summary>
 	Private Function juminAsterisk(sinbunNum As String) As String
 		Select Case Len(sinbunNum)
-			Case 10 : juminAsterisk = Left(sinbunNum, 3) & "***" & Right(sinbunNum, 4)
-			Case 11 : juminAsterisk = Left(sinbunNum, 3) & "****" & Right(sinbunNum, 4)
-			Case 13 : juminAsterisk = Left(sinbunNum, 7) & "*******"
-			Case Else : juminAsterisk = Left(sinbunNum, 8) & "********"
+			Case 10 : juminAsterisk = Strings.Left(sinbunNum, 3) & "***" & Strings.Right(sinbunNum, 4)
+			Case 11 : juminAsterisk = Strings.Left(sinbunNum, 3) & "****" & Strings.Right(sinbunNum, 4)
+			Case 13 : juminAsterisk = Strings.Left(sinbunNum, 7) & "*******"
+			Case Else : juminAsterisk = Strings.Left(sinbunNum, 8) & "********"
 		End Select
 	End Function
 

@@ -1,6 +1,6 @@
 Imports pelnodexCalculateStructure.clsCalculateStructure
 Imports pelnodexModCommon.modCommon
-Imports pelnodexModComSpread.modComSpread
+Imports talleRio.modComSpread
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
@@ -901,6 +901,50 @@ Module modCashAuth
 
         t = Nothing
         snDuplicateKumakUpdated = True
+    End Function
+
+    ''' <summary>
+    ''' Cancels the card approval of snR.cardR over the card network. On success the cancel row (ca_cancel '1')
+    ''' stands beside the original, which is set to '2'; the card log row is written, the payment row's card
+    ''' amount is moved to cash in sTable and the sn log row (job "15", 카드환불) is written.
+    ''' </summary>
+    Public Function cardAuthCancel(ByVal snR As snRecord, sTable As String, noMessage As Boolean) As Boolean
+        Dim cardR As cardRecord = snR.cardR
+        Dim ErrMsg As String = "", AuthNum As String = "", ResultStr As String = ""
+        Dim AuthYmd As String = cardR.AuthDate
+        Dim cardAuth As New pelnodexCardAuth.clsCardAuth
+
+        cardAuth.NP_CardSet(cardR.Saup, "4", cardR.Amount, cardR.Vat, cardR.svcKumak, cardR.cardNO, cardR.Halbu, ErrMsg, AuthNum, AuthYmd, ResultStr, cardR.AuthNum)
+        If Left(ResultStr, 1) <> "1" Then
+            If noMessage = False Then Msg("카드 승인취소가 되지 않았습니다.!!" + vbCrLf + "오류내용: " + ErrMsg, MessageBoxButtons.OK, 1, "")
+            Return False
+        End If
+
+        Dim cardKey As String = " WHERE ca_ymd = @ymd AND ca_number = @number AND ca_cancel = '0' AND ca_sunapgu = @sunapgu AND ca_saup = @saup" &
+                                " AND ca_weibgu = @weibgu AND ca_chart = @chart AND ca_yuhyung = @yuhyung AND ca_jinchal = @jinchal AND ca_sugi = @sugi"
+        Dim sSql As String = "CREATE TEMPORARY TABLE card_cancel SELECT * FROM card" & cardKey & ";" &
+            " UPDATE card_cancel SET ca_cancel = '1', ca_prevauthnum = ca_authnum, ca_prevokymd = ca_authdate, ca_authnum = @authnum, ca_authdate = @authdate, ca_van = @van;" &
+            " UPDATE card SET ca_cancel = '2'" & cardKey & ";" &
+            " INSERT INTO card SELECT * FROM card_cancel; DROP TEMPORARY TABLE card_cancel;" &
+            " UPDATE " & sTable & " SET sn_cash = sn_cash + sn_card, sn_card = 0 WHERE sn_auto = @auto"
+        Using cmd As New MySql.Data.MySqlClient.MySqlCommand(sSql, myCon)
+            Dim names() As String = {"@ymd", "@number", "@sunapgu", "@saup", "@weibgu", "@chart", "@yuhyung", "@jinchal", "@sugi", "@authnum", "@authdate", "@van", "@auto"}
+            Dim values() As Object = {cardR.Ymd, cardR.Number, cardR.sunapGu, cardR.Saup, cardR.Weibgu, cardR.Chart, cardR.Yuhyung, cardR.Jinchal, cardR.Sugi,
+                                      AuthNum, Left(AuthYmd, 12), Trim(WSREC.Setup234), snR.Auto}
+            For i As Integer = 0 To names.Length - 1
+                cmd.Parameters.AddWithValue(names(i), values(i))
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+
+        cardR.Cancel = "1"
+        cardR.prevAuthNum = cardR.AuthNum
+        cardR.prevOkymd = cardR.AuthDate
+        cardR.AuthNum = AuthNum
+        cardR.AuthDate = Left(AuthYmd, 12)
+        cardLogTableInsert(cardR)
+        snLogSave("15", snR.Saup, snR.Weibgu, snR.Chart, snR.Yuhyung, snR.Jinchal, snR.Ymd, snR.Number)
+        Return True
     End Function
 
 End Module
