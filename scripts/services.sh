@@ -13,9 +13,7 @@ fi
 mysql -e "CREATE USER IF NOT EXISTS 'talle'@'localhost' IDENTIFIED BY 'talle';
   CREATE USER IF NOT EXISTS 'talle'@'127.0.0.1' IDENTIFIED BY 'talle';
   GRANT ALL ON *.* TO 'talle'@'localhost'; GRANT ALL ON *.* TO 'talle'@'127.0.0.1';"
-if ! mysql -e "USE \`$DB\`" 2>/dev/null; then
-  mysql -e "CREATE DATABASE \`$DB\`" && mysql "$DB" < src/schema.sql
-fi
+mysql -e "CREATE DATABASE IF NOT EXISTS \`$DB\`" && mysql "$DB" < src/schema.sql
 if ! lpstat -r >/dev/null 2>&1 || lpstat -r | grep -q "not running"; then
   (service cups start >/dev/null 2>&1 || /usr/sbin/cupsd) ; sleep 2
 fi
@@ -24,6 +22,6 @@ if ! lpstat -p PDF >/dev/null 2>&1; then
 fi
 lpoptions -d PDF >/dev/null
 if ! pgrep -f "mono VanServer.exe" >/dev/null; then
-  (cd bin && nohup mono VanServer.exe >/tmp/vanserver.log 2>&1 &)
+  (cd bin && setsid mono VanServer.exe </dev/null >/tmp/vanserver.log 2>&1 &)
   sleep 2
 fi

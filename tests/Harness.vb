@@ -15,7 +15,7 @@ Public Module Harness
 
     <STAThread>
     Public Sub Main(ByVal args() As String)
-        Host.Program.Open("talle_test")
+        Host.Program.Open(If(Environment.GetEnvironmentVariable("TALLE_TEST_DB"), "talle_test"))
         Dim t As New Timer With {.Interval = 150}
         AddHandler t.Tick, AddressOf Answer
         t.Start()

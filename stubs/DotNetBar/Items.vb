@@ -33,7 +33,7 @@ Namespace DevComponents.DotNetBar
         Inherits ToolStripControlHost
 
         Public Sub New()
-            MyBase.New(New CheckBox With {.BackColor = Color.Transparent})
+            MyBase.New(New CheckBox With {.BackColor = SystemColors.Control})
         End Sub
 
         Public Property Checked As Boolean
