@@ -27,7 +27,9 @@ Module modKFTC
     Declare Sub CallPosSetPath Lib "kftcpos.dll" (ByVal caPath As String)
     Declare Sub CallPosSetKey Lib "kftcpos.dll" (ByVal a As Integer, ByVal b As Integer, ByVal c As Integer)
 
-    Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationname As String, ByVal lpKeyName As String, ByVal lsString As String, ByVal lplFilename As String) As Long
+    ' The value and the path are passed as LPStr (only read): Mono copies a VB Declare string back by its length in
+    ' characters, which fails on Korean text.
+    Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationname As String, ByVal lpKeyName As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lsString As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lplFilename As String) As Long
     ''' <summary>
     ''' lpReturnedString must already hold nSize characters of space, because the call writes the
     ''' value into it.
