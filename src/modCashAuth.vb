@@ -930,7 +930,7 @@ Module modCashAuth
         Using cmd As New MySql.Data.MySqlClient.MySqlCommand(sSql, myCon)
             Dim names() As String = {"@ymd", "@number", "@sunapgu", "@saup", "@weibgu", "@chart", "@yuhyung", "@jinchal", "@sugi", "@authnum", "@authdate", "@van", "@auto"}
             Dim values() As Object = {cardR.Ymd, cardR.Number, cardR.sunapGu, cardR.Saup, cardR.Weibgu, cardR.Chart, cardR.Yuhyung, cardR.Jinchal, cardR.Sugi,
-                                      AuthNum, Left(AuthYmd, 12), Trim(WSREC.Setup234), snR.Auto}
+                                      AuthNum, AuthYmd, Trim(WSREC.Setup234), snR.Auto}
             For i As Integer = 0 To names.Length - 1
                 cmd.Parameters.AddWithValue(names(i), values(i))
             Next
@@ -941,7 +941,7 @@ Module modCashAuth
         cardR.prevAuthNum = cardR.AuthNum
         cardR.prevOkymd = cardR.AuthDate
         cardR.AuthNum = AuthNum
-        cardR.AuthDate = Left(AuthYmd, 12)
+        cardR.AuthDate = AuthYmd
         cardLogTableInsert(cardR)
         snLogSave("15", snR.Saup, snR.Weibgu, snR.Chart, snR.Yuhyung, snR.Jinchal, snR.Ymd, snR.Number)
         Return True
