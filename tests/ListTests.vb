@@ -54,7 +54,7 @@ Public Module ListTests
         f.rb_Gubun1.Checked = True : Dates(f, "2026-12-01", "2026-12-02") : f.txt_code.Text = "00000001"
         f.btn_mSearch.PerformClick()
         Check(s.RowCount = 5 AndAlso Text(s, 1, 0) = "2026년 12월 01일 합계", "chart filter")
-        f.txt_code.Text = "" : f.chksaupja.Checked = True
+        f.txt_code.Text = "" : f.chksaupja.CheckState = CheckState.Checked
         f.btn_mSearch.PerformClick()
         Check(s.RowCount = 3 AndAlso Text(s, 0, 18) = "1", "사업자 filter")
         Dates(f, "2025-01-01", "2025-01-01")

@@ -36,15 +36,6 @@ Namespace DevComponents.DotNetBar
             MyBase.New(New CheckBox With {.BackColor = SystemColors.Control})
         End Sub
 
-        Public Property Checked As Boolean
-            Get
-                Return DirectCast(Control, CheckBox).Checked
-            End Get
-            Set(v As Boolean)
-                DirectCast(Control, CheckBox).Checked = v
-            End Set
-        End Property
-
         Public Property CheckState As CheckState
             Get
                 Return DirectCast(Control, CheckBox).CheckState

@@ -187,21 +187,11 @@ Namespace FarPoint.Win.Spread
     End Class
 
     Public Class ColumnHeader
-        Private ReadOnly sheet As SheetView
-        Private shown As Boolean = True
+        Inherits RowHeader
 
         Friend Sub New(sheet As SheetView)
-            Me.sheet = sheet
+            MyBase.New(sheet)
         End Sub
-
-        Public Property Visible As Boolean
-            Get
-                Return shown
-            End Get
-            Set(v As Boolean)
-                shown = v : sheet.Changed()
-            End Set
-        End Property
 
         ' The header cell of a column (one header row): its Value is the column's Label.
         Public ReadOnly Property Cells(row As Integer, column As Integer) As Cell
@@ -211,8 +201,9 @@ Namespace FarPoint.Win.Spread
         End Property
     End Class
 
+    ' A header band of the sheet that can be hidden (the row header; the column header adds its cells).
     Public Class RowHeader
-        Private ReadOnly sheet As SheetView
+        Protected ReadOnly sheet As SheetView
         Private shown As Boolean = True
 
         Friend Sub New(sheet As SheetView)
