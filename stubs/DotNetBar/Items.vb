@@ -33,7 +33,7 @@ Namespace DevComponents.DotNetBar
         Inherits ToolStripControlHost
 
         Public Sub New()
-            MyBase.New(New CheckBox With {.BackColor = SystemColors.Control})
+            MyBase.New(New CheckBox With {.BackColor = SystemColors.Control, .AutoSize = True})
         End Sub
 
         Public Property CheckState As CheckState
