@@ -2,6 +2,7 @@
 ' a cash receipt over NP (called by clsCashAuth.NPCashAuthCancel). NP is the VAN stand-in (stubs/VanServer) at
 ' [VAN] Host/Port of suclient.ini in the program folder; the request is the cash-receipt layout that server reads
 ' (approval "bq"; cancel "bs" with the original approval number and date) and the reply its reply layout.
+' NP_CardSet does the same for a card payment (modCashAuth.cardAuthCancel cancels the kiosk card payments through it).
 Imports System.Net.Sockets
 
 Namespace pelnodexCardAuth
