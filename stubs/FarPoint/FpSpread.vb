@@ -125,13 +125,13 @@ Namespace FarPoint.Win.Spread
         ' Finds the rows and columns that fit, from the sheet's first shown row and column.
         Private Sub Measure(sheet As SheetView)
             shownRows.Clear() : shownColumns.Clear()
-            headerHeight = If(sheet.ColumnHeader.Visible, 22, 0) : rowHeaderWidth = If(sheet.RowHeader.Visible, 40, 0)
+            headerHeight = 22 : rowHeaderWidth = 40
             sheet.TopRow = Math.Max(0, Math.Min(sheet.TopRow, sheet.RowCount - 1))
             sheet.LeftColumn = Math.Max(0, Math.Min(sheet.LeftColumn, sheet.ColumnCount - 1))
             Dim y = headerHeight, x = rowHeaderWidth
             For r = sheet.TopRow To sheet.RowCount - 1
                 If y >= hBar.Top Then Exit For
-                If sheet.Rows(r).Visible Then shownRows.Add(r) : y += sheet.Rows(r).Height
+                shownRows.Add(r) : y += Row.Height
             Next
             For c = sheet.LeftColumn To sheet.ColumnCount - 1
                 If x >= vBar.Left Then Exit For
@@ -187,7 +187,7 @@ Namespace FarPoint.Win.Spread
         Friend Shared Sub DrawGrid(g As Graphics, sheet As SheetView, rows As List(Of Integer), columns As List(Of Integer),
                                    headerH As Integer, rowHeaderW As Integer, grid As Boolean, font As Font, fore As Color, active As Point)
             Dim xs = Edges(rowHeaderW, columns.Select(Function(c) sheet.Columns(c).Width))
-            Dim ys = Edges(headerH, rows.Select(Function(r) sheet.Rows(r).Height))
+            Dim ys = Edges(headerH, rows.Select(Function(r) Row.Height))
             If headerH > 0 Then
                 For i = 0 To columns.Count - 1
                     HeaderBox(g, New Rectangle(xs(i), 0, xs(i + 1) - xs(i), headerH), sheet.Columns(columns(i)).Label, font)
@@ -263,10 +263,7 @@ Namespace FarPoint.Win.Spread
                     End Using
                 End If
             Else
-                Dim align = If(d Is Nothing, CellHorizontalAlignment.General, d.HorizontalAlignment)
-                sf.Alignment = If(align = CellHorizontalAlignment.Center, StringAlignment.Center,
-                               If(align = CellHorizontalAlignment.Right OrElse (align = CellHorizontalAlignment.General AndAlso SheetView.IsNumber(v)),
-                                  StringAlignment.Far, StringAlignment.Near))
+                sf.Alignment = If(SheetView.IsNumber(v), StringAlignment.Far, StringAlignment.Near)
                 Using b As New SolidBrush(If(d Is Nothing OrElse d.ForeColor.IsEmpty, fore, d.ForeColor))
                     g.DrawString(SheetView.TextOf(v), f, b, Rectangle.Inflate(box, -2, 0), sf)
                 End Using
@@ -282,7 +279,7 @@ Namespace FarPoint.Win.Spread
             If sheet Is Nothing OrElse e.X >= vBar.Left OrElse e.Y >= hBar.Top Then Return
             Measure(sheet)
             Dim xs = Edges(rowHeaderWidth, shownColumns.Select(Function(c) sheet.Columns(c).Width))
-            Dim ys = Edges(headerHeight, shownRows.Select(Function(r) sheet.Rows(r).Height))
+            Dim ys = Edges(headerHeight, shownRows.Select(Function(r) FarPoint.Win.Spread.Row.Height))
             Dim ci = xs.FindLastIndex(Function(x) x <= e.X), ri = ys.FindLastIndex(Function(y) y <= e.Y)
             Dim columnHeader = e.Y < headerHeight, rowHeader = e.X < rowHeaderWidth
             Dim onColumn = ci >= 0 AndAlso ci < shownColumns.Count, onRow = ri >= 0 AndAlso ri < shownRows.Count
@@ -322,7 +319,7 @@ Namespace FarPoint.Win.Spread
             Dim n = sheet.RowCount * sheet.ColumnCount, start = sheet.ActiveRowIndex * sheet.ColumnCount + sheet.ActiveColumnIndex
             For k = 1 To n
                 Dim p = ((start + k) Mod n + n) Mod n, r = p \ sheet.ColumnCount, c = p Mod sheet.ColumnCount
-                If sheet.Rows(r).Visible AndAlso sheet.Columns(c).Visible AndAlso
+                If sheet.Columns(c).Visible AndAlso
                    sheet.TextAt(r, c).IndexOf(text, StringComparison.OrdinalIgnoreCase) >= 0 Then
                     sheet.ActiveRowIndex = r : sheet.ActiveColumnIndex = c
                     If Not shownRows.Contains(r) Then sheet.TopRow = r

@@ -50,10 +50,10 @@ Namespace FarPoint.Win.Spread
         ' a sheet wider than the page is scaled down to its width.
         Public Sub PrintSheet(sheetIndex As Integer)
             Dim sheet = Sheets(sheetIndex), info = If(sheet.PrintInfo, New PrintInfo())
-            Dim rows = Enumerable.Range(0, sheet.RowCount).Where(Function(r) sheet.Rows(r).Visible).ToList()
+            Dim rows = Enumerable.Range(0, sheet.RowCount).ToList()
             Dim columns = Enumerable.Range(0, sheet.ColumnCount).Where(Function(c) sheet.Columns(c).Visible).ToList()
-            Dim headerH = If(sheet.ColumnHeader.Visible, 22, 0)
-            Dim rowHeaderW = If(info.ShowRowHeader = PrintHeader.Show OrElse (info.ShowRowHeader = PrintHeader.Inherit AndAlso sheet.RowHeader.Visible), 40, 0)
+            Dim headerH = 22
+            Dim rowHeaderW = If(info.ShowRowHeader = PrintHeader.Hide, 0, 40)
             Dim width = rowHeaderW + columns.Sum(Function(c) sheet.Columns(c).Width)
             Dim pages As New List(Of List(Of Integer)), page = 0
             Using doc As New PrintDocument()
@@ -80,8 +80,8 @@ Namespace FarPoint.Win.Spread
                             Dim room = (b.Height - top) / scale - headerH, used = 0, current As New List(Of Integer)
                             pages.Add(current)
                             For Each r In rows
-                                If current.Count > 0 AndAlso used + sheet.Rows(r).Height > room Then current = New List(Of Integer) : pages.Add(current) : used = 0
-                                current.Add(r) : used += sheet.Rows(r).Height
+                                If current.Count > 0 AndAlso used + Row.Height > room Then current = New List(Of Integer) : pages.Add(current) : used = 0
+                                current.Add(r) : used += Row.Height
                             Next
                         End If
                         PageHeader(g, info.Header, page + 1, pages.Count, b, True)

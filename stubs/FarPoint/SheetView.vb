@@ -5,9 +5,6 @@ Imports FarPoint.Win.Spread.Model
 Namespace FarPoint.Win.Spread
 
     Public Enum CellHorizontalAlignment
-        General
-        Left
-        Center
         Right
     End Enum
 
@@ -19,7 +16,6 @@ Namespace FarPoint.Win.Spread
         Public Value, Tag, CellType As Object
         Public ForeColor As Color
         Public Font As Font
-        Public HorizontalAlignment As CellHorizontalAlignment
     End Class
 
     ' One cell or a range of cells: reading gives the first cell's setting, setting changes every cell.
@@ -92,45 +88,13 @@ Namespace FarPoint.Win.Spread
                 SetAll(Sub(d) d.Font = v)
             End Set
         End Property
-
-        Public Property HorizontalAlignment As CellHorizontalAlignment
-            Get
-                Return items(0).HorizontalAlignment
-            End Get
-            Set(v As CellHorizontalAlignment)
-                SetAll(Sub(d) d.HorizontalAlignment = v)
-            End Set
-        End Property
     End Class
 
     Public Class Row
-        Private ReadOnly sheet As SheetView
-        Private h As Integer = 20, shown As Boolean = True
+        Friend Const Height As Integer = 20
         Friend ReadOnly Data As New Dictionary(Of Integer, CellData)
 
-        Friend Sub New(sheet As SheetView)
-            Me.sheet = sheet
-        End Sub
-
         Public Property Tag As Object
-
-        Public Property Height As Integer
-            Get
-                Return h
-            End Get
-            Set(v As Integer)
-                h = v : sheet.Changed()
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return shown
-            End Get
-            Set(v As Boolean)
-                shown = v : sheet.Changed()
-            End Set
-        End Property
     End Class
 
     Public Class Column
@@ -145,7 +109,6 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         Public ReadOnly Property Index As Integer
-        Public Property Locked As Boolean
 
         ' The column header's text; Columns(label) finds the column by it.
         Public Property Label As String
@@ -187,10 +150,10 @@ Namespace FarPoint.Win.Spread
     End Class
 
     Public Class ColumnHeader
-        Inherits RowHeader
+        Private ReadOnly sheet As SheetView
 
         Friend Sub New(sheet As SheetView)
-            MyBase.New(sheet)
+            Me.sheet = sheet
         End Sub
 
         ' The header cell of a column (one header row): its Value is the column's Label.
@@ -198,25 +161,6 @@ Namespace FarPoint.Win.Spread
             Get
                 Return New Cell(sheet, New List(Of CellData) From {sheet.Columns(column).Header})
             End Get
-        End Property
-    End Class
-
-    ' A header band of the sheet that can be hidden (the row header; the column header adds its cells).
-    Public Class RowHeader
-        Protected ReadOnly sheet As SheetView
-        Private shown As Boolean = True
-
-        Friend Sub New(sheet As SheetView)
-            Me.sheet = sheet
-        End Sub
-
-        Public Property Visible As Boolean
-            Get
-                Return shown
-            End Get
-            Set(v As Boolean)
-                shown = v : sheet.Changed()
-            End Set
         End Property
     End Class
 
@@ -243,12 +187,10 @@ Namespace FarPoint.Win.Spread
 
         Public Sub New()
             ColumnHeader = New ColumnHeader(Me)
-            RowHeader = New RowHeader(Me)
         End Sub
 
         Public Property SheetName As String = ""
         Public ReadOnly Property ColumnHeader As ColumnHeader
-        Public ReadOnly Property RowHeader As RowHeader
         Public Property ActiveRowIndex As Integer
         Public Property ActiveColumnIndex As Integer
         Public Property Protect As Boolean
@@ -320,7 +262,7 @@ Namespace FarPoint.Win.Spread
 
         ' Inserts count empty rows before row; spans below move down with their rows.
         Public Sub AddRows(row As Integer, count As Integer)
-            rowList.InsertRange(row, Enumerable.Range(0, count).Select(Function(i) New Row(Me)))
+            rowList.InsertRange(row, Enumerable.Range(0, count).Select(Function(i) New Row()))
             MoveSpans(row, count)
         End Sub
 
