@@ -146,6 +146,7 @@ Public Module CardTests
 
     Public Sub Test_J11_MediHomeCardCancel()
         Sql("DELETE FROM medisunap") : Sql("DELETE FROM " & SnTable)
+        File.Delete(Path.Combine(Application.StartupPath, "medihome_ledger.txt"))
         For Each c In {"1", "2"}    ' chart 2's approval is already cancelled
             Sql("INSERT INTO " & SnTable & " (sn_saup, sn_weibgu, sn_ymd, sn_number, sn_chart, sn_suname) VALUES ('01', '2', @p0, @p1, @p2, '환자')", Today, c, "0000000" & c)
             Sql("INSERT INTO medisunap (mh_payid, mh_snauto, mh_chart, mh_acquirecd, mh_aprvno, mh_aprvymd, mh_aprvamt, mh_aprvcancel) VALUES (@p0, LAST_INSERT_ID(), @p1, '02', @p2, @p3, 10000, @p4)",
@@ -165,6 +166,13 @@ Public Module CardTests
         Replies.Enqueue("OK")
         RightClick(f, "spr_MHCardlist1_CellClick", f.spr_MHCardlist1, 0)(0).PerformClick()
         Check(Seen.Count = 3 AndAlso Seen(2) = "이미 취소된 건입니다" AndAlso Scalar("SELECT COUNT(*) FROM " & SnTable) = 1, "a cancelled row refused")
+        ' chart 1's payment back as not cancelled here: the service has cancelled it already and refuses
+        Sql("INSERT INTO " & SnTable & " (sn_auto, sn_ymd, sn_number, sn_chart) SELECT mh_snauto, @p0, 1, mh_chart FROM medisunap WHERE mh_payid = 'P/1/X'", Today)
+        Sql("UPDATE medisunap SET mh_aprvcancel = 0 WHERE mh_payid = 'P/1/X'")
+        f.btn_mSearch.PerformClick()
+        Replies.Enqueue("Yes") : Replies.Enqueue("OK")
+        RightClick(f, "spr_MHCardlist1_CellClick", f.spr_MHCardlist1, RowOf(ss, "00000001"))(0).PerformClick()
+        Check(Seen.Count = 5 AndAlso Seen(4) = "결제취소를 실패하였습니다." AndAlso Scalar("SELECT COUNT(*) FROM " & SnTable) = 2, "the service's refusal shown, nothing removed")
     End Sub
 
     Public Sub Test_J24_CashARS()
