@@ -10,13 +10,4 @@ Namespace FarPoint.Win.Spread.CellType
     ' Shown as a check box, checked when the value reads as True; a click does not toggle it.
     Public Class CheckBoxCellType
     End Class
-
-    Public Class TextCellType
-    End Class
-End Namespace
-
-' frmCashList.3.vb imports this namespace and uses nothing from it.
-Namespace FarPoint.Win.ComplexBorders
-    Public Class ComplexBorder
-    End Class
 End Namespace

@@ -1,5 +1,5 @@
-/* Stands in for Koces_POS.dll (and Koces_POS_TEST.dll), whose KSNET_cash_authA / KSNET_cash_cancelA are
-   imported in src/modCashAuth.vb: sends the cash-receipt request to the VAN stand-in at [VAN] Host/Port of
+/* Stands in for Koces_POS.dll, whose KSNET_cash_authA / KSNET_cash_cancelA are imported in
+   src/modCashAuth.vb: sends the cash-receipt request to the VAN stand-in at [VAN] Host/Port of
    suclient.ini and lays the reply bytes (code page 949, as the real library hands them over) into the
    KSNETCashRes structure, whose fields sit at the reply's positions up to Notice2.
    Returns the reply length, or the failures the code knows:
