@@ -2,6 +2,7 @@
 ' by file name (DllReflection) after a kiosk card cancel. Instead of printing, CardCancelRollSet appends the slip it
 ' would print to the text file named by suclient.ini [Kiosk] SlipFile (relative to the program folder).
 Imports System.IO
+Imports pelnodexModCommon.modCommon
 
 Namespace pelnodexKioskRollPrtNew
     Public Class clsKioskRollPrt
@@ -19,21 +20,7 @@ Namespace pelnodexKioskRollPrtNew
                 slip.AppendLine(labels(i) & ": " & values(i))
             Next
             slip.AppendLine(New String("-"c, 40))
-            File.AppendAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, SlipFile()), slip.ToString())
+            File.AppendAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, clientSetupRead("Kiosk", "SlipFile")), slip.ToString())
         End Sub
-
-        ''' <summary>[Kiosk] SlipFile of suclient.ini in the program folder.</summary>
-        Private Function SlipFile() As String
-            Dim section As String = ""
-            For Each line As String In File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "suclient.ini"))
-                line = line.Trim()
-                If line.StartsWith("[") Then
-                    section = line.Trim("["c, "]"c).Trim()
-                ElseIf section.Equals("Kiosk", StringComparison.OrdinalIgnoreCase) AndAlso line.Split("="c)(0).Trim().Equals("SlipFile", StringComparison.OrdinalIgnoreCase) Then
-                    Return line.Substring(line.IndexOf("="c) + 1).Trim()
-                End If
-            Next
-            Return ""
-        End Function
     End Class
 End Namespace
