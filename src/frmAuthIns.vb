@@ -44,7 +44,7 @@ Public Class frmAuthIns
 
 
         ' This must come after P_New, which blanks the time.
-        txt_Time.Text = Format(Date.Now, "hhmm")
+        txt_Time.Text = Format(Date.Now, "HHmm")
 
     End Sub
     Private Sub btn_mSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_mSave.Click
@@ -121,9 +121,9 @@ Public Class frmAuthIns
         WSSQL = WSSQL & vbLf & ", '" & SqlEsc(txt_Chart.Text) & "'"
         WSSQL = WSSQL & vbLf & ", '" & SqlEsc(lblSuname.Text) & "'"
         WSSQL = WSSQL & vbLf & ", '" & SqlEsc(Replace(txt_Kumak.Text, ",", "")) & "'"
-        ' The approval date is the date digits followed by the time digits. "09:30" in the mask
-        ' becomes "0930".
-        WSSQL = WSSQL & vbLf & ", '" & Replace(dt_pDate.Text, "-", "") & "" & ChkNumeric(txt_Time.Text) & "'"
+        ' The approval date is the date digits followed by the time digits and seconds "00" (14 digits, as the
+        ' card list reads it). "09:30" in the mask becomes "093000".
+        WSSQL = WSSQL & vbLf & ", '" & Replace(dt_pDate.Text, "-", "") & "" & ChkNumeric(txt_Time.Text) & "00'"
         WSSQL = WSSQL & vbLf & ", '" & SqlEsc(txt_AuthNum.Text) & "'"
         WSSQL = WSSQL & vbLf & ", '0'"
         WSSQL = WSSQL & vbLf & ", '0'"
@@ -221,7 +221,7 @@ Public Class frmAuthIns
 
             ' Format "#,###" turns 15000 into "15,000" and 0 into "". Save strips the commas
             ' again.
-            txt_Kumak.Text = Format(Val(txt_Kumak.Text), "#,###")
+            txt_Kumak.Text = Format(Val(Replace(txt_Kumak.Text, ",", "")), "#,###")
             txt_Sum.Text = txt_Kumak.Text
 
         End If
@@ -229,7 +229,7 @@ Public Class frmAuthIns
 
     Private Sub txt_Kumak_LostFocus(sender As Object, e As EventArgs) Handles txt_Kumak.LostFocus
         If txt_Kumak.Text <> "" Then
-            txt_Kumak.Text = Format(Val(txt_Kumak.Text), "#,###")
+            txt_Kumak.Text = Format(Val(Replace(txt_Kumak.Text, ",", "")), "#,###")
             txt_Sum.Text = txt_Kumak.Text
 
         End If

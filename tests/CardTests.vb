@@ -50,6 +50,8 @@ Public Module CardTests
                     Next
                     a.txt_Kumak.Text = "15000"
                     Run(a, "txt_Kumak_KeyDown", a.txt_Kumak, New KeyEventArgs(Keys.Enter))
+                    Run(a, "txt_Kumak_KeyDown", a.txt_Kumak, New KeyEventArgs(Keys.Enter))    ' a second Enter, then leaving the box
+                    Run(a, "txt_Kumak_LostFocus", a.txt_Kumak, EventArgs.Empty)
                     got.Add(a.txt_Kumak.Text & "|" & a.txt_Sum.Text)
                     a.com_Halbu.SelectedIndex = 2
                     a.txt_MemberNM.Text = "한결가맹점" : a.txt_AuthNum.Text = "30001234" : a.txt_Meaib.Text = "신한카드" : a.txt_Time.Text = "0930"
@@ -67,7 +69,7 @@ Public Module CardTests
             File.WriteAllBytes(ini, saved)
         End Try
         Check(Scalar("SELECT CONCAT_WS('|', ca_ymd, ca_cancel, ca_saup, ca_chart, ca_suname, ca_amount, ca_authdate, ca_authnum, ca_halbu, ca_meaibmyung, ca_username)" &
-                     " FROM card WHERE ca_sugi = 'S' AND ca_number = 8") = Today & "|0|01|00000123|홍길동|15000|" & Today & "0930|30001234|3개월|신한카드|" & USERNAME AndAlso
+                     " FROM card WHERE ca_sugi = 'S' AND ca_number = 8") = Today & "|0|01|00000123|홍길동|15000|" & Today & "093000|30001234|3개월|신한카드|" & USERNAME AndAlso
               Scalar("SELECT " & Decryptsql("ca_cardno", "c") & " FROM card WHERE ca_number = 8") = "9410123456781234", "slip saved with the next manual number")
     End Sub
 
@@ -117,7 +119,8 @@ Public Module CardTests
         Run(f, "spr_Cardlist1_ButtonClicked", f.spr_Cardlist1, New EditorNotifyEventArgs(0, ss.Columns("취소").Index))
         Check(Seen.Count = 2 AndAlso Seen(1).StartsWith("카드취소가 완료되었습니다."), "confirmed and told: " & String.Join(" / ", Seen))
         Check(Scalar("SELECT GROUP_CONCAT(ca_cancel, ca_prevauthnum, ca_authnum <> @p0 ORDER BY ca_cancel) FROM card", authNum) = "1" & authNum & "1,20", "cancel row beside the original, now '2'")
-        Check(Scalar("SELECT COUNT(*) FROM cardlog WHERE ca_cancel = '1' AND ca_prevauthnum = @p0", authNum) = 1, "card log row")
+        Check(Scalar("SELECT COUNT(*) FROM card WHERE ca_cancel = '1' AND ca_username = @p0", USERNAME) = 1 AndAlso
+              Scalar("SELECT COUNT(*) FROM cardlog WHERE ca_cancel = '1' AND ca_prevauthnum = @p0 AND ca_username = @p1", authNum, USERNAME) = 1, "cancel row and card log row by the user who cancels")
         Check(Scalar("SELECT CONCAT(sn_cash, '|', sn_card) FROM " & SnTable & " WHERE sn_number = 1") = "20000|0", "card amount moved to cash")
         Check(Scalar("SELECT sn_etc6 FROM snlog" & Left(Today, 4)) = "카드환불", "sn log row, job 15")
         Check(Scalar("SELECT CONCAT(sn_kicash, '|', sn_kicard) FROM " & SnTable & " WHERE sn_number = 2") = "20000|0", "later payment updated")
@@ -198,5 +201,9 @@ Public Module CardTests
             End Sub))
         Call New frmCashARS().ShowDialog()
         Check(Scalar("SELECT COUNT(*) FROM cash") = 2, "Cancel writes nothing")
+        Dim f = OpenList(), s = f.spr_Cashlist1.Sheets(0)
+        f.dt_pSYmd.Text = Format(Now, "yyyy-MM-dd") : f.dt_pEYmd.Text = f.dt_pSYmd.Text
+        f.btn_mSearch.PerformClick()
+        Check(s.Cells(0, 2).Text = "외래" AndAlso s.Cells(0, 6).Text = "****" AndAlso s.Cells(0, 8).Text = "ARS12345" AndAlso s.Cells(0, 10).Text = "5000", "the ARS receipt listed")
     End Sub
 End Module
