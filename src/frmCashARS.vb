@@ -6,10 +6,10 @@ Public Class frmCashARS
 
     Private Sub btn_mSave_Click(sender As Object, e As EventArgs) Handles btn_mSave.Click
         ' The receipt is recorded like frmAuthIns.Save records a manual card slip: dated the approval day and
-        ' numbered after the highest receipt number.
+        ' numbered after the highest receipt number, as an outpatient ('2') receipt.
         Dim authYmd As Date = CDate(txt_AuthYmd.Text)
-        Using cmd As New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO cash (ca_gubun, ca_ymd, ca_number, ca_cancel, ca_cash, ca_kumak, ca_okymd, ca_authnum, ca_username, ca_enctype)" &
-                " SELECT '0', @ymd, IFNULL(MAX(ca_number), 0) + 1, '0', @amount, @amount, @okymd, @authnum, @user, @enctype FROM cash", pelnodexModCommon.modCommon.myCon)
+        Using cmd As New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO cash (ca_gubun, ca_ymd, ca_number, ca_cancel, ca_weibgu, ca_cash, ca_kumak, ca_okymd, ca_authnum, ca_username, ca_enctype)" &
+                " SELECT '0', @ymd, IFNULL(MAX(ca_number), 0) + 1, '0', '2', @amount, @amount, @okymd, @authnum, @user, @enctype FROM cash", pelnodexModCommon.modCommon.myCon)
             cmd.Parameters.AddWithValue("@ymd", Format(authYmd, "yyyyMMdd"))
             cmd.Parameters.AddWithValue("@amount", pelnodexModCommon.modCommon.myVal(txt_Cash.Text))
             cmd.Parameters.AddWithValue("@okymd", Format(authYmd, "yyyyMMddHHmmss"))

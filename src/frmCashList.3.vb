@@ -124,9 +124,8 @@ Partial Public Class frmCashList
                             spr_Cashlist1.Sheets(0).Cells(iRow, 5).Value = TItem.Suname '수진자
                             Jumin = DecryptValue(TItem.Jumin, TItem.EncType)
                             ' Shows all but the last four characters, then "****"; 13 digits keep
-                            ' the first 9. Jumin needs at least four characters, since Left with a
-                            ' negative length raises ArgumentException.
-                            spr_Cashlist1.Sheets(0).Cells(iRow, 6).Value = VB.Left(Jumin, Len(Jumin) - 4) & "****" '주민(사업자)번호
+                            ' the first 9. A Jumin shorter than four characters shows as "****".
+                            spr_Cashlist1.Sheets(0).Cells(iRow, 6).Value = VB.Left(Jumin, Math.Max(Len(Jumin) - 4, 0)) & "****" '주민(사업자)번호
 
                             ' Only "1" is cancelled. "0" and "2" show as approved, and any other
                             ' code leaves the column blank. The daily sums below count every code
