@@ -106,10 +106,10 @@ Partial Public Class frmCashList
                         ' counted as an approval.
                         If Card.Cancel = "1" Then
                             CardSum.CancelCnt += 1
-                            CardSum.CancelMoney += (Card.Kumak + Card.Vat)
+                            CardSum.CancelMoney += Card.Kumak
                         Else
                             CardSum.AuthCnt += 1
-                            CardSum.AuthMoney += (Card.Kumak + Card.Vat)
+                            CardSum.AuthMoney += Card.Kumak
                         End If
                     Next
                     ' The last day never reaches the break check inside the loop, so it is closed
