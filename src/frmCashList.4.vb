@@ -184,9 +184,8 @@ Partial Public Class frmCashList
                         MediCardSql = MediCardSql & String.Format(" AND mh_aprvymd >= '{0}' AND mh_aprvymd <= '{1}' ", SYMD, EYMD)
                     End If
                 Else
-                    ' SYY is text, so VB converts it to a number before adding. The loop relies on
-                    ' the end year being later than the start year, because it stops only when
-                    ' SYYMM equals EYY.
+                    ' SYY is text, so VB converts it to a number before adding. The loop stops when
+                    ' SYYMM reaches or passes EYY, so a start year after the end year ends it too.
                     SYYMM = SYY + 1
                     ' The first branch reads the start-year table. For example, a range spanning
                     ' three years reads the start-year table here, then the next two years in the
@@ -225,7 +224,7 @@ Partial Public Class frmCashList
                             MediCardSql = MediCardSql & String.Format(" AND mh_aprvymd >= '{0}' AND mh_aprvymd <= '{1}' ", SYMD, EYMD)
                         End If
 
-                        If SYYMM = EYY Then Exit Do
+                        If SYYMM >= EYY Then Exit Do
                         SYYMM = SYYMM + 1
                     Loop
                 End If
