@@ -218,7 +218,7 @@ Partial Public Class frmCashList
                             Case Else
                                 FilePath = "현금영수증오류리스트"
                         End Select
-                        If spr_Cashlist3.Sheets(sheetNum).GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data) < 1 Then
+                        If spr_Cashlist3.Sheets(sheetNum).GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data) + 1 < 1 Then
                             Msg("저장할 자료가 없습니다.", MessageBoxButtons.OK, 1, "")
                             Exit Sub
                         End If
@@ -243,7 +243,7 @@ Partial Public Class frmCashList
 
                     Case 2
                         FilePath = "카드사별집계"
-                        If spr_Cardlist3.Sheets(0).GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data) < 1 Then
+                        If spr_Cardlist3.Sheets(0).GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data) + 1 < 1 Then
                             Msg("저장할 자료가 없습니다.", MessageBoxButtons.OK, 1, "")
                             Exit Sub
                         End If
@@ -269,7 +269,7 @@ Partial Public Class frmCashList
 
                     Case 2
                         FilePath = "카드사별집계"
-                        If spr_MHCardlist3.Sheets(0).GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data) < 1 Then
+                        If spr_MHCardlist3.Sheets(0).GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data) + 1 < 1 Then
                             Msg("저장할 자료가 없습니다.", MessageBoxButtons.OK, 1, "")
                             Exit Sub
                         End If
