@@ -923,14 +923,14 @@ Module modCashAuth
         Dim cardKey As String = " WHERE ca_ymd = @ymd AND ca_number = @number AND ca_cancel = '0' AND ca_sunapgu = @sunapgu AND ca_saup = @saup" &
                                 " AND ca_weibgu = @weibgu AND ca_chart = @chart AND ca_yuhyung = @yuhyung AND ca_jinchal = @jinchal AND ca_sugi = @sugi"
         Dim sSql As String = "CREATE TEMPORARY TABLE card_cancel SELECT * FROM card" & cardKey & ";" &
-            " UPDATE card_cancel SET ca_cancel = '1', ca_prevauthnum = ca_authnum, ca_prevokymd = ca_authdate, ca_authnum = @authnum, ca_authdate = @authdate, ca_van = @van;" &
+            " UPDATE card_cancel SET ca_cancel = '1', ca_prevauthnum = ca_authnum, ca_prevokymd = ca_authdate, ca_authnum = @authnum, ca_authdate = @authdate, ca_van = @van, ca_username = @user;" &
             " UPDATE card SET ca_cancel = '2'" & cardKey & ";" &
             " INSERT INTO card SELECT * FROM card_cancel; DROP TEMPORARY TABLE card_cancel;" &
             " UPDATE " & sTable & " SET sn_cash = sn_cash + sn_card, sn_card = 0 WHERE sn_auto = @auto"
         Using cmd As New MySql.Data.MySqlClient.MySqlCommand(sSql, myCon)
-            Dim names() As String = {"@ymd", "@number", "@sunapgu", "@saup", "@weibgu", "@chart", "@yuhyung", "@jinchal", "@sugi", "@authnum", "@authdate", "@van", "@auto"}
+            Dim names() As String = {"@ymd", "@number", "@sunapgu", "@saup", "@weibgu", "@chart", "@yuhyung", "@jinchal", "@sugi", "@authnum", "@authdate", "@van", "@user", "@auto"}
             Dim values() As Object = {cardR.Ymd, cardR.Number, cardR.sunapGu, cardR.Saup, cardR.Weibgu, cardR.Chart, cardR.Yuhyung, cardR.Jinchal, cardR.Sugi,
-                                      AuthNum, AuthYmd, Trim(WSREC.Setup234), snR.Auto}
+                                      AuthNum, AuthYmd, Trim(WSREC.Setup234), USERNAME, snR.Auto}
             For i As Integer = 0 To names.Length - 1
                 cmd.Parameters.AddWithValue(names(i), values(i))
             Next
@@ -942,6 +942,7 @@ Module modCashAuth
         cardR.prevOkymd = cardR.AuthDate
         cardR.AuthNum = AuthNum
         cardR.AuthDate = AuthYmd
+        cardR.Username = USERNAME
         cardLogTableInsert(cardR)
         snLogSave("15", snR.Saup, snR.Weibgu, snR.Chart, snR.Yuhyung, snR.Jinchal, snR.Ymd, snR.Number)
         Return True

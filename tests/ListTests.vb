@@ -102,13 +102,13 @@ Public Module ListTests
     Public Sub Test_J06_CardLists()
         Sql("DELETE FROM card")
         For Each r In {({"20261201", 1, "0", "신한카드", 10000}), ({"20261201", 2, "1", "국민카드", 5000}), ({"20261202", 1, "0", "신한카드", 2000})}
-            Sql("INSERT INTO card (ca_ymd, ca_number, ca_cancel, ca_chart, ca_meaibmyung, ca_amount, ca_authdate, ca_authnum, ca_tax) VALUES (@p0, @p1, @p2, '00000001', @p3, @p4, CONCAT(@p0, '100000'), 'C1', '0')", r(0), r(1), r(2), r(3), r(4))
+            Sql("INSERT INTO card (ca_ymd, ca_number, ca_cancel, ca_chart, ca_meaibmyung, ca_amount, ca_authdate, ca_authnum, ca_tax) VALUES (@p0, @p1, @p2, '00000001', @p3, @p4, CONCAT(@p0, '100000'), 'C1', @p4 / 10)", r(0), r(1), r(2), r(3), r(4))
         Next
         Dim f = OpenList(kiosk:=True), s = f.spr_Cardlist1.Sheets(0)
         Dates(f, "2026-12-01", "2026-12-02")
         f.btn_mSearch.PerformClick()
         Check(s.RowCount = 6 AndAlso Text(s, 0, 0) = "2026-12-01" AndAlso Text(s, 0, 7) = "승인" AndAlso Text(s, 1, 7) = "취소", "card list by date")
-        Check(Text(s, 2, 4) = "1/1" AndAlso Text(s, 2, 7) = "10,000/5,000" AndAlso Text(s, 5, 4) = "2/1" AndAlso Text(s, 5, 7) = "12,000/5,000", "day subtotals and total")
+        Check(Text(s, 2, 4) = "1/1" AndAlso Text(s, 2, 7) = "10,000/5,000" AndAlso Text(s, 5, 4) = "2/1" AndAlso Text(s, 5, 7) = "12,000/5,000", "day subtotals and total: the amounts, VAT included")
         f.tab_CardControl.SelectedTabIndex = 1 : f.btn_mSearch.PerformClick()
         s = f.spr_Cardlist2.Sheets(0)
         Check(s.RowCount = 6 AndAlso Text(s, 0, 0) = "국민카드" AndAlso Text(s, 1, 0) = "신한카드", "card list by company")
@@ -141,6 +141,13 @@ Public Module ListTests
         Check(s.RowCount = 2 AndAlso Enumerable.Range(0, 2).Any(Function(r) Text(s, r, 0) = "국민" AndAlso Text(s, r, 4) = "1" AndAlso Text(s, r, 5) = "3000"), "daily per-acquirer summary")
         Dates(f, "2026-12-03", "2026-12-03") : f.tab_MHCardControl.SelectedTabIndex = 0 : f.btn_mSearch.PerformClick()
         Check(f.spr_MHCardlist1.Sheets(0).RowCount = 3 AndAlso Text(f.spr_MHCardlist1.Sheets(0), 0, 3) = "00000002", "list 1 by approval date")
+        ' A start year after the end year: the query's year loop ends (built apart, so a fault fails instead of hanging).
+        Dates(f, "2027-01-01", "2026-11-03")
+        Dim built As New Threading.Thread(Sub() Run(f, "MediCardSql", 1)) With {.IsBackground = True}
+        built.Start()
+        Check(built.Join(10000), "the query of a start year after the end year is built")
+        f.btn_mSearch.PerformClick()
+        Check(f.spr_MHCardlist1.Sheets(0).RowCount = 0, "and the search returns no rows")
     End Sub
 
     Private Function Pdfs() As Integer
@@ -185,6 +192,13 @@ Public Module ListTests
             Check(ws.GetRow(0).GetCell(3).StringCellValue = "차트번호" AndAlso ws.GetRow(1).GetCell(3).StringCellValue = "00000001" AndAlso
                   ws.GetRow(3).GetCell(0).StringCellValue = "총 합 계 ===>", "the saved .xls holds the header, the rows and the total")
         End Using
+        File.Delete(path)
+        Sql("DELETE FROM card")
+        Sql("INSERT INTO card (ca_ymd, ca_number, ca_cancel, ca_chart, ca_meaibmyung, ca_amount) VALUES ('20261201', 1, '0', '00000001', '신한카드', 10000)")
+        f.tab_List.SelectedTabIndex = 1 : f.tab_CardControl.SelectedTabIndex = 2 : f.btn_mSearch.PerformClick()
+        Replies.Enqueue("save:" & path)
+        f.btn_mExcel.PerformClick()
+        Check(f.spr_Cardlist3.Sheets(0).RowCount = 1 AndAlso File.Exists(path), "a one-row summary saved")
         File.Delete(path)
     End Sub
 
