@@ -169,13 +169,13 @@ Public Class clsCashAuth
 
     End Sub
 
-    Public Function VarPtr(ByVal e As Object) As Integer
-        '*** VarPtr: 변수의 메모리위치를 Integer 형식으로 돌려줍니다.
+    Public Function VarPtr(ByVal e As Object) As Long
+        '*** VarPtr: 변수의 메모리위치를 Long 형식으로 돌려줍니다.
 
 
         Dim GC As System.Runtime.InteropServices.GCHandle
         GC = System.Runtime.InteropServices.GCHandle.Alloc(e, Runtime.InteropServices.GCHandleType.Pinned)
-        VarPtr = GC.AddrOfPinnedObject.ToInt32
+        VarPtr = GC.AddrOfPinnedObject.ToInt64
         GC.Free()
     End Function
     ''' <summary>

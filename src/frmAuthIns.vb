@@ -178,9 +178,9 @@ Public Class frmAuthIns
         If e.KeyCode = 13 Then
 
             If Trim(txt_Chart.Text) <> "" Then
-                ' CInt throws on non-numeric input. The chart is padded to 8 digits, so "123"
-                ' becomes "00000123", before the lookup so it matches the stored form.
-                txt_Chart.Text = Format(CInt(txt_Chart.Text), "00000000")
+                ' A numeric chart is padded to 8 digits, so "123" becomes "00000123", before the lookup so
+                ' it matches the stored form. Other input is kept as typed, as in the list's chart box.
+                txt_Chart.Text = If(IsNumeric(txt_Chart.Text), Format(Val(txt_Chart.Text), "00000000"), txt_Chart.Text)
                 Call SuNameQuery(txt_Chart.Text)
                 txt_Card1.Focus()
             Else
@@ -193,7 +193,7 @@ Public Class frmAuthIns
     Private Sub txt_Chart_LostFocus(sender As Object, e As EventArgs) Handles txt_Chart.LostFocus
 
         If Trim(txt_Chart.Text) <> "" Then
-            txt_Chart.Text = Format(CInt(txt_Chart.Text), "00000000")
+            txt_Chart.Text = If(IsNumeric(txt_Chart.Text), Format(Val(txt_Chart.Text), "00000000"), txt_Chart.Text)
         End If
 
     End Sub

@@ -395,9 +395,9 @@ Partial Public Class frmCashList
             g = DirectCast(dm.Groups(i), FarPoint.Win.Spread.Model.Group)
 
             Dim aggModel As IAggregationSupport = g.GroupFooter.DataModel
-            aggModel.SetCellAggregationType(0, 10, FarPoint.Win.Spread.Model.AggregationType.Sum)
             aggModel.SetCellAggregationType(0, 11, FarPoint.Win.Spread.Model.AggregationType.Sum)
             aggModel.SetCellAggregationType(0, 12, FarPoint.Win.Spread.Model.AggregationType.Sum)
+            aggModel.SetCellAggregationType(0, 13, FarPoint.Win.Spread.Model.AggregationType.Sum)
         Next
         spr_Cardlist1.Sheets(0).Models.Data = dm
     End Sub
@@ -416,9 +416,9 @@ Partial Public Class frmCashList
         For i As Integer = 0 To dm.Groups.Count - 1
             g = DirectCast(dm.Groups(i), FarPoint.Win.Spread.Model.Group)
             Dim aggModel As IAggregationSupport = g.GroupFooter.DataModel
-            aggModel.SetCellAggregationType(0, 10, FarPoint.Win.Spread.Model.AggregationType.Sum)
             aggModel.SetCellAggregationType(0, 11, FarPoint.Win.Spread.Model.AggregationType.Sum)
             aggModel.SetCellAggregationType(0, 12, FarPoint.Win.Spread.Model.AggregationType.Sum)
+            aggModel.SetCellAggregationType(0, 13, FarPoint.Win.Spread.Model.AggregationType.Sum)
         Next
         spr_Cardlist2.Sheets(0).Models.Data = dm
     End Sub

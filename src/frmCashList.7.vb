@@ -203,6 +203,7 @@ Partial Public Class frmCashList
                         End If
 
                     Case 1
+                        FilePath = "현금영수증미송신리스트"
                         If spr_Cashlist2.Sheets(0).GetLastNonEmptyRow(FarPoint.Win.Spread.NonEmptyItemFlag.Data) < 1 Then
                             Msg("저장할 자료가 없습니다.", MessageBoxButtons.OK, 1, "")
                             Exit Sub
@@ -358,6 +359,9 @@ Partial Public Class frmCashList
         If e.RowHeader = True Or e.ColumnHeader = True Then Exit Sub
 
         If e.Button = MouseButtons.Right Then
+            ' A right-click does not move the active row, so the clicked row is made active here: the menu's
+            ' handlers work on the active row.
+            sender.ActiveSheet.ActiveRowIndex = e.Row
             ' Both grids share this handler and are told apart by control name, so renaming either
             ' grid stops its context menu.
             Select Case sender.name.toUpper
@@ -386,8 +390,8 @@ Partial Public Class frmCashList
         Dim strYmd As String
 
         With spr_Cardlist1.Sheets(0)
-            ' The active row is checked again here, so a row is deleted only if it still shows S
-            ' in column 19, whatever row was under the mouse when the menu opened.
+            ' The active row is the right-clicked one (spr_Cashlist1_CellClick); it is checked again here, so a row
+            ' is deleted only if it still shows S in column 19.
             If UCase(Trim(.Cells(.ActiveRowIndex, 19).Text)) = "S" Then
                 If Msg("수기등록 전표를 삭제하시겠습니까?", MessageBoxButtons.YesNo, 1, "") = System.Windows.Forms.DialogResult.Yes Then
                     ' Column 0 holds the slip date as dashed text. The dashes are stripped because

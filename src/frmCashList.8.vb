@@ -122,7 +122,7 @@ Partial Public Class frmCashList
                             sSQL = sSQL + vbCrLf + " VALUES ( "
                             sSQL = sSQL & vbCrLf & " '" & e.VanGu & "', '0', '" & e.Ymd & "', " & e.Number & ", '" & CashAmt & "', '" & e.Sunapgu & "', '" & e.Saup & "', "
                             sSQL = sSQL & "'" & e.Weibgu & "', '" & e.Chart & "', '" & e.Yuhyung & "', "
-                            sSQL = sSQL & vbCrLf & " '" & e.Jinchal & "', '" & e.Suname & "', " & Encryptsql(Orgjumin) & ", " & e.Kumak & ", '" & kocesAuthDate & "', '" & kocesAuthNo & "', " & e.Kumak & ", " & e.Vat & ", " & e.Svckumak & ", '', '', '', '', "
+                            sSQL = sSQL & vbCrLf & " '" & e.Jinchal & "', '" & e.Suname & "', " & Encryptsql(Orgjumin) & ", " & e.Cash & ", '" & kocesAuthDate & "', '" & kocesAuthNo & "', " & e.Kumak & ", " & e.Vat & ", " & e.Svckumak & ", '', '', '', '', "
                             sSQL = sSQL & vbCrLf & " '" & sunjumin & "', "
                             sSQL = sSQL & "'" & Okymd & "', '', '', '" & cUsrR.ID & "', '" & e.Etc1 & "', '" & e.Etc2 & "', '" & e.Etc3 & "', '"
                             sSQL = sSQL & e.Etc4 & "', '" & e.Etc5 & "', DATE_FORMAT(NOW(), '%Y%m%d%H%i%S'), '" & COMNAME & "', '" & e.Enctype & "' ) "

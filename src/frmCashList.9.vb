@@ -210,7 +210,7 @@ Partial Public Class frmCashList
 							sMessage = sMessage & vbNewLine & " ca_ptcardcd, ca_ptcardno, ca_username, ca_etc1, ca_etc2, ca_etc3, ca_etc4, ca_etc5, ca_sysdate, ca_comname, ca_enctype ) "
 							sMessage = sMessage & vbNewLine & " VALUES ( "
 							sMessage = sMessage & vbNewLine & " '" & SqlText(.VanGu) & "', '0', '" & SqlText(.Ymd) & "', " & .Number & ", '1', '" & SqlText(.Sunapgu) & "', '" & SqlText(.Saup) & "', '" & SqlText(.Weibgu) & "', "
-							sMessage = sMessage & vbNewLine & " '" & SqlText(.Chart) & "', '" & SqlText(.Yuhyung) & "', '" & SqlText(.Jinchal) & "', '" & SqlText(.Suname) & "', " & Encryptsql(sjumin) & ", " & .Kumak & ", '" & SqlText(.Okymd) & "', "
+							sMessage = sMessage & vbNewLine & " '" & SqlText(.Chart) & "', '" & SqlText(.Yuhyung) & "', '" & SqlText(.Jinchal) & "', '" & SqlText(.Suname) & "', " & Encryptsql(sjumin) & ", " & .Cash & ", '" & SqlText(.Okymd) & "', "
 							sMessage = sMessage & vbNewLine & " '" & SqlText(.AuthNum) & "', " & .Kumak & ", " & .Vat & ", " & .Svckumak & ", '', '', '" & SqlText(.Allot) & "', '', '" & SqlText(.PrevAuthnum) & "', '" & SqlText(.PreOkymd) & "', '', '', "
 							sMessage = sMessage & vbNewLine & " '" & SqlText(cUsrR.ID) & "', '" & SqlText(.Etc1) & "', '" & SqlText(.Etc2) & "', '" & SqlText(.Etc3) & "', '" & SqlText(.Etc4) & "', '" & SqlText(.Etc5) & "', DATE_FORMAT(NOW(), '%Y%m%d%H%i%S'), '" & SqlText(COMNAME) & "', '" & SqlText(.EncType) & "' ) "
 							My_EXECUTE(myCon, sMessage, "")
@@ -234,6 +234,8 @@ Partial Public Class frmCashList
 		' The cancel menu opens only on a right-click on a data cell, never on a header.
 		If Not e.RowHeader And Not e.ColumnHeader Then
 			If e.Button = MouseButtons.Right Then
+				' A right-click does not move the active row; the menu's handler works on the active row.
+				spr_MHCardlist1.ActiveSheet.ActiveRowIndex = e.Row
 				MenuBar.SetContextMenuEx(sender, MediCard)
 			End If
 		End If

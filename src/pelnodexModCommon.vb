@@ -43,9 +43,13 @@ Namespace Global.pelnodexModCommon
             Return dt
         End Function
 
-        Public Sub My_EXECUTE(ByVal con As MySqlConnection, ByVal sql As String, ByVal db As String)
+        ''' <summary>Runs sql, with @p0, @p1 ... as values when they are given (Nothing as "").</summary>
+        Public Sub My_EXECUTE(ByVal con As MySqlConnection, ByVal sql As String, ByVal db As String, ParamArray values() As Object)
             UseDb(con, db)
             Using cmd As New MySqlCommand(sql, con)
+                For i As Integer = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, If(values(i), ""))
+                Next
                 cmd.ExecuteNonQuery()
             End Using
         End Sub

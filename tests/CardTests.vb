@@ -9,12 +9,11 @@ Public Module CardTests
     Private ReadOnly Today As String = Format(Now, "yyyyMMdd")
     Private ReadOnly SnTable As String = "sn" & Left(Today, 4)
 
-    ''' <summary>Right-clicks row of grid (the grid makes it the active row, then raises CellClick to the form's handler);
-    ''' returns the entries of the context menu that opened.</summary>
+    ''' <summary>Right-clicks row of grid (the grid raises CellClick to the form's handler; the active row stays where it
+    ''' was); returns the entries of the context menu that opened.</summary>
     Private Function RightClick(f As frmCashList, handler As String, grid As FpSpread, row As Integer) As ToolStripItemCollection
         Dim menu = CType(Field(f.MenuBar, "_menu"), ContextMenuStrip)
         menu.Items.Clear()
-        grid.Sheets(0).ActiveRowIndex = row
         Run(f, handler, grid, New CellClickEventArgs(row, 0, MouseButtons.Right, False, False))
         Return menu.Items
     End Function
@@ -38,6 +37,10 @@ Public Module CardTests
                     Dim a = CType(form, frmAuthIns)
                     got.Add(String.Join(",", a.com_Saup.Items.Cast(Of Object)) & "|" & a.txt_MemberNM.Text & "|" & a.com_Halbu.Items.Count & a.com_Halbu.Items(12))
                     a.com_Saup.SelectedIndex = 0
+                    a.txt_Chart.Text = "12a"
+                    Run(a, "txt_Chart_KeyDown", a.txt_Chart, New KeyEventArgs(Keys.Enter))
+                    Run(a, "txt_Chart_LostFocus", a.txt_Chart, EventArgs.Empty)
+                    got.Add(a.txt_Chart.Text)
                     a.txt_Chart.Text = "123"
                     Run(a, "txt_Chart_KeyDown", a.txt_Chart, New KeyEventArgs(Keys.Enter))
                     got.Add(a.txt_Chart.Text & "|" & a.lblSuname.Text & "|" & a.lblSaup.Text)
@@ -59,11 +62,12 @@ Public Module CardTests
                     a.btn_mExit.PerformClick()
                 End Sub))
             OpenList().btnManualAuth.PerformClick()
-            Check(got.Count = 7, "the manual slip form opened modally: " & String.Join(" / ", got))
+            Check(got.Count = 8, "the manual slip form opened modally: " & String.Join(" / ", got))
             Check(got(0) = "01 사업자,02 사업자|이전가맹점|1336개월", "businesses from doctor, member name from suclient.ini, 13 instalments: " & got(0))
-            Check(got(1) = "00000123|홍길동|123-45-67890", "chart padded to 8 digits, patient's name and business shown: " & got(1))
-            Check(got.Skip(2).Take(4).All(Function(s) s = "True"), "each card-number box advances to the next after four digits")
-            Check(got(6) = "15,000|15,000", "amount formatted: " & got(6))
+            Check(got(1) = "12a", "a chart with a letter kept as typed: " & got(1))
+            Check(got(2) = "00000123|홍길동|123-45-67890", "chart padded to 8 digits, patient's name and business shown: " & got(2))
+            Check(got.Skip(3).Take(4).All(Function(s) s = "True"), "each card-number box advances to the next after four digits")
+            Check(got(7) = "15,000|15,000", "amount formatted: " & got(7))
             Check(clientSetupRead("KOCES Setup", "MemberNM") = "한결가맹점", "member name kept in suclient.ini")
         Finally
             File.WriteAllBytes(ini, saved)
@@ -88,12 +92,13 @@ Public Module CardTests
         Check(f.spr_Cardlist1.Sheets(0).Cells(0, 1).Text = "1" AndAlso f.spr_Cardlist1.Sheets(0).Cells(1, 19).Text = "", "list reloaded without it")
     End Sub
 
-    ' A card payment of chart: its approval in card and its row in sn{year} (sn_etc14 "1" marks a manual slip).
+    ' A card payment of chart: its approval in card and its row in sn{year} (sn_etc14 "1" marks a manual slip); the name
+    ' and the memo hold an apostrophe.
     Private Sub CardPayment(chart As String, authNum As String, authDate As String, Optional manual As String = "")
-        Sql("INSERT INTO card (ca_ymd, ca_number, ca_cancel, ca_sunapgu, ca_saup, ca_weibgu, ca_chart, ca_yuhyung, ca_amount, ca_authdate, ca_authnum, ca_cardno, ca_cardnm, ca_halbu)" &
-            " VALUES (@p0, 1, '0', '1', '01', '1', @p1, '00', 20000, @p2, @p3, '9410123456781234', '신한', '00')", Today, chart, authDate, authNum)
-        Sql("INSERT INTO " & SnTable & " (sn_saup, sn_weibgu, sn_ymd, sn_number, sn_chart, sn_yuhyung, sn_sunapgu, sn_card, sn_boninkumak, sn_num1, sn_num2, sn_etc14)" &
-            " VALUES ('01', '1', @p0, 1, @p1, '00', '1', 20000, 20000, 'R1', '1', @p2)", Today, chart, manual)
+        Sql("INSERT INTO card (ca_ymd, ca_number, ca_cancel, ca_sunapgu, ca_saup, ca_weibgu, ca_chart, ca_yuhyung, ca_suname, ca_amount, ca_authdate, ca_authnum, ca_cardno, ca_cardnm, ca_halbu)" &
+            " VALUES (@p0, 1, '0', '1', '01', '1', @p1, '00', 'O''Neil', 20000, @p2, @p3, '9410123456781234', '신한', '00')", Today, chart, authDate, authNum)
+        Sql("INSERT INTO " & SnTable & " (sn_saup, sn_weibgu, sn_ymd, sn_number, sn_chart, sn_yuhyung, sn_sunapgu, sn_card, sn_boninkumak, sn_num1, sn_num2, sn_etc14, sn_suname, sn_memoment)" &
+            " VALUES ('01', '1', @p0, 1, @p1, '00', '1', 20000, 20000, 'R1', '1', @p2, 'O''Neil', '보호자''s 카드')", Today, chart, manual)
     End Sub
 
     Private Sub CleanCardTables()
@@ -157,6 +162,7 @@ Public Module CardTests
         Next
         Dim f = OpenList()
         f.tab_List.SelectedTabIndex = 2 : f.btn_mSearch.PerformClick()
+        f.spr_MHCardlist1.Sheets(0).ActiveRowIndex = 1    ' chart 2's row, clicked before
         Dim menu = RightClick(f, "spr_MHCardlist1_CellClick", f.spr_MHCardlist1, 0)
         Check(menu.Count = 1 AndAlso menu(0).Text = f.mnuMediCardCancel.Text, "the medical-home card menu")
         Replies.Enqueue("Yes") : Replies.Enqueue("OK")

@@ -25,9 +25,8 @@ Public Module CashTests
             ymd, n, cancel, weibgu, okymd, authNum, van)
     End Sub
 
-    ''' <summary>Right-clicks row r of the receipt list (the click makes it the active row); returns the context menu.</summary>
+    ''' <summary>Right-clicks row r of the receipt list (the active row stays where it was); returns the context menu.</summary>
     Private Function RightClick(ByVal f As talleRio.frmCashList, ByVal r As Integer) As ContextMenuStrip
-        f.spr_Cashlist1.Sheets(0).ActiveRowIndex = r
         Run(f, "spr_Cashlist1_CellClick", f.spr_Cashlist1, New FarPoint.Win.Spread.CellClickEventArgs(r, 0, MouseButtons.Right, False, False))
         Return CType(Field(f.MenuBar, "_menu"), ContextMenuStrip)
     End Function
@@ -43,6 +42,7 @@ Public Module CashTests
             Sql("INSERT INTO " & sn & " (sn_saup, sn_weibgu, sn_ymd, sn_number, sn_chart, sn_yuhyung, sn_sunapgu, sn_jinchal, sn_cash, " &
                 "sn_cashyongkumak, sn_cashyongnum, sn_sinbunnum) VALUES ('1', '2', @p0, 7, '00000001', '11', '1', 'D1', 0, 11000, @p1, " & Encryptsql(Jumin) & ")", ymd, authNum)
             f.btn_mSearch.PerformClick()
+            f.spr_Cashlist1.Sheets(0).ActiveRowIndex = 1    ' the day's subtotal row, clicked before
             Dim menu = RightClick(f, 0)
             Check(menu.Visible AndAlso menu.Items(0).Text = "취소", "the cash menu opens on an approved row")
             If van = "4" Then
@@ -154,7 +154,10 @@ Public Module CashTests
     End Sub
 
     Public Sub Test_J23_VarPtr()
-        Check(Cash.VarPtr(New Byte() {1, 2, 3}) <> 0, "address of a pinned array")
+        Dim data As Byte() = {1, 2, 3}
+        Dim pin = Runtime.InteropServices.GCHandle.Alloc(data, Runtime.InteropServices.GCHandleType.Pinned)   ' kept in place while read
+        Check(Cash.VarPtr(data) = pin.AddrOfPinnedObject().ToInt64(), "the pinned array's whole address")
+        pin.Free()
     End Sub
 
     Public Sub Test_J03_Rule_EncryptedValuesReadBack()

@@ -286,7 +286,8 @@ Namespace FarPoint.Win.Spread
             If Not (columnHeader OrElse onRow) OrElse Not (rowHeader OrElse onColumn) Then Return
             Dim row = If(onRow, shownRows(ri), 0), column = If(onColumn, shownColumns(ci), 0)
             Dim onCell = Not columnHeader AndAlso Not rowHeader
-            If onCell Then sheet.ActiveRowIndex = row : sheet.ActiveColumnIndex = column : Invalidate()
+            ' As in the grid it stands in for, only the left button moves the active cell.
+            If onCell AndAlso e.Button = MouseButtons.Left Then sheet.ActiveRowIndex = row : sheet.ActiveColumnIndex = column : Invalidate()
             RaiseEvent CellClick(Me, New CellClickEventArgs(row, column, e.Button, columnHeader, rowHeader))
             If onCell AndAlso e.Button = MouseButtons.Left AndAlso TypeOf sheet.CellTypeAt(row, column) Is ButtonCellType Then
                 RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(row, column))
