@@ -94,12 +94,12 @@ Partial Public Class frmCashList
                             sSQL = sSQL + vbCrLf + " ca_svckumak, ca_cardno, ca_endterm, ca_allot, ca_cardpass, ca_prevauthnum, ca_prevokymd, ca_ptcardcd, ca_ptcardno, ca_username, ca_etc1, ca_etc2, ca_etc3, ca_etc4, ca_etc5, ca_vangu, ca_enctype ) "
                             sSQL = sSQL + vbCrLf + " VALUES ( "
                             sSQL = sSQL & vbCrLf & " '0', '" & e.Ymd & "', " & e.Number & ", '1', '" & e.Sunapgu & "', '" & e.Saup & "', "
-                            sSQL = sSQL & "'" & e.Weibgu & "', '" & e.Chart & "', '" & e.Yuhyung & "', '" & e.Jinchal & "', '" & e.Suname & "', "
+                            sSQL = sSQL & "'" & e.Weibgu & "', '" & e.Chart & "', '" & e.Yuhyung & "', '" & e.Jinchal & "', @p0, "
                             sSQL = sSQL & vbCrLf & " " & Encryptsql(Orgjumin) & ", " & e.Cash & ", '" & kocesAuthDate & "', '" & kocesAuthNo & "', " & e.Kumak & ", " & e.Vat & ", " & e.Svckumak & ", '', '', '', '', "
                             sSQL = sSQL & "'" & sunjumin & "', "
                             sSQL = sSQL & vbCrLf & " '" & Okymd & "', '', '', '" & cUsrR.ID & "', '" & e.Etc1 & "', '" & e.Etc2 & "', " _
                                         & " '" & e.Etc3 & "' , '" & e.Etc4 & "', '" & e.Etc5 & "', '" & e.VanGu & "', '" & e.Enctype & "'  ) "
-                            My_EXECUTE(myCon, sSQL, "")
+                            My_EXECUTE(myCon, sSQL, "", e.Suname)
 
                             sSQL = " UPDATE cash SET "
                             sSQL = sSQL + vbCrLf + " ca_cancel = '2' "
@@ -122,11 +122,11 @@ Partial Public Class frmCashList
                             sSQL = sSQL + vbCrLf + " VALUES ( "
                             sSQL = sSQL & vbCrLf & " '" & e.VanGu & "', '0', '" & e.Ymd & "', " & e.Number & ", '" & CashAmt & "', '" & e.Sunapgu & "', '" & e.Saup & "', "
                             sSQL = sSQL & "'" & e.Weibgu & "', '" & e.Chart & "', '" & e.Yuhyung & "', "
-                            sSQL = sSQL & vbCrLf & " '" & e.Jinchal & "', '" & e.Suname & "', " & Encryptsql(Orgjumin) & ", " & e.Cash & ", '" & kocesAuthDate & "', '" & kocesAuthNo & "', " & e.Kumak & ", " & e.Vat & ", " & e.Svckumak & ", '', '', '', '', "
+                            sSQL = sSQL & vbCrLf & " '" & e.Jinchal & "', @p0, " & Encryptsql(Orgjumin) & ", " & e.Cash & ", '" & kocesAuthDate & "', '" & kocesAuthNo & "', " & e.Kumak & ", " & e.Vat & ", " & e.Svckumak & ", '', '', '', '', "
                             sSQL = sSQL & vbCrLf & " '" & sunjumin & "', "
                             sSQL = sSQL & "'" & Okymd & "', '', '', '" & cUsrR.ID & "', '" & e.Etc1 & "', '" & e.Etc2 & "', '" & e.Etc3 & "', '"
                             sSQL = sSQL & e.Etc4 & "', '" & e.Etc5 & "', DATE_FORMAT(NOW(), '%Y%m%d%H%i%S'), '" & COMNAME & "', '" & e.Enctype & "' ) "
-                            My_EXECUTE(myCon, sSQL, "")
+                            My_EXECUTE(myCon, sSQL, "", e.Suname)
                         End If
 
                         sSQL = " UPDATE sn" & Strings.Left(e.Ymd, 4) & " SET "

@@ -16,12 +16,12 @@ Public Module CashTests
         End Select
     End Function
 
-    ''' <summary>The cash row the host writes for an approved receipt (chart 00000001, 11000 won).</summary>
+    ''' <summary>The cash row the host writes for an approved receipt (chart 00000001, a name with an apostrophe, 11000 won).</summary>
     Private Sub Receipt(ByVal ymd As String, ByVal n As Integer, ByVal van As String, ByVal authNum As String, ByVal okymd As String,
                         ByVal weibgu As String, ByVal cancel As String)
         Sql("INSERT INTO cash (ca_gubun, ca_ymd, ca_number, ca_cancel, ca_sunapgu, ca_saup, ca_weibgu, ca_chart, ca_yuhyung, ca_jinchal, " &
             "ca_suname, ca_jumin, ca_cash, ca_okymd, ca_authnum, ca_kumak, ca_vat, ca_etc3, ca_etc4, ca_vangu, ca_enctype) VALUES ('0', @p0, @p1, @p2, " &
-            "'1', '1', @p3, '00000001', '11', 'D1', '홍길동', " & Encryptsql(Jumin) & ", 11000, @p4, @p5, 10000, 1000, '0', '0', @p6, '1')",
+            "'1', '1', @p3, '00000001', '11', 'D1', 'O''Neil', " & Encryptsql(Jumin) & ", 11000, @p4, @p5, 10000, 1000, '0', '0', @p6, '1')",
             ymd, n, cancel, weibgu, okymd, authNum, van)
     End Sub
 
