@@ -164,13 +164,23 @@ Namespace DevComponents.DotNetBar.Controls
 End Namespace
 
 Namespace DevComponents.Editors.DateTimeAdv
+    Public Class MonthCalendarItem
+        Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle
+        Public ReadOnly Property CommandsBackgroundStyle As New DevComponents.DotNetBar.ElementStyle
+        Public ReadOnly Property NavigationBackgroundStyle As New DevComponents.DotNetBar.ElementStyle
+        Public Property CalendarDimensions As Size
+        Public Property ClearButtonVisible As Boolean
+        Public Property TodayButtonVisible As Boolean
+        Public Property DisplayMonth As Date
+    End Class
+
     ' A date picker whose Text reads yyyy-MM-dd; setting Text to a date (or a date string) sets the date.
     Public Class DateTimeInput
         Inherits DateTimePicker
         Implements ISupportInitialize
         Public ReadOnly Property BackgroundStyle As New DevComponents.DotNetBar.ElementStyle
         Public ReadOnly Property ButtonDropDown As New DevComponents.DotNetBar.InputButtonSettings
-        Public ReadOnly Property MonthCalendar As New DevComponents.DotNetBar.CalendarSettings
+        Public ReadOnly Property MonthCalendar As New MonthCalendarItem
         Public Property InputHorizontalAlignment As DevComponents.Editors.eHorizontalAlignment
         Public Property IsPopupCalendarOpen As Boolean
         Public Property Style As DevComponents.DotNetBar.eDotNetBarStyle

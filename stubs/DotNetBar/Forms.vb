@@ -17,7 +17,7 @@ Namespace DevComponents.DotNetBar
         End Sub
     End Class
 
-    Public Class SchemeColor
+    Public Class ColorEx
         Public Property ColorSchemePart As eColorSchemePart
     End Class
 
@@ -26,10 +26,10 @@ Namespace DevComponents.DotNetBar
         Public Property [Class] As String
         Public Property CornerType As eCornerType
         Public Property Alignment As StringAlignment
-        Public ReadOnly Property BackColor1 As New SchemeColor
-        Public ReadOnly Property BackColor2 As New SchemeColor
-        Public ReadOnly Property BorderColor As New SchemeColor
-        Public ReadOnly Property ForeColor As New SchemeColor
+        Public ReadOnly Property BackColor1 As New ColorEx
+        Public ReadOnly Property BackColor2 As New ColorEx
+        Public ReadOnly Property BorderColor As New ColorEx
+        Public ReadOnly Property ForeColor As New ColorEx
         Public Property Border As eBorderType
         Public Property GradientAngle As Integer
         Public Property BackColorSchemePart As eColorSchemePart
@@ -55,15 +55,5 @@ Namespace DevComponents.DotNetBar
                 If Button IsNot Nothing Then Button.Visible = v
             End Set
         End Property
-    End Class
-
-    Public Class CalendarSettings
-        Public ReadOnly Property BackgroundStyle As New ElementStyle
-        Public ReadOnly Property CommandsBackgroundStyle As New ElementStyle
-        Public ReadOnly Property NavigationBackgroundStyle As New ElementStyle
-        Public Property CalendarDimensions As Size
-        Public Property ClearButtonVisible As Boolean
-        Public Property TodayButtonVisible As Boolean
-        Public Property DisplayMonth As Date
     End Class
 End Namespace

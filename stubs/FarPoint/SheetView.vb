@@ -172,11 +172,6 @@ Namespace FarPoint.Win.Spread
         Public Property FooterHorizontalAlignment As CellHorizontalAlignment
     End Class
 
-    Public Class SheetModels
-        ' The sheet's data model as seen by the grouping code: a GroupDataModel without groups.
-        Public Property Data As Object = New GroupDataModel()
-    End Class
-
     Public Class SheetView
         Friend Owner As FpSpread
         Friend TopRow, LeftColumn As Integer
@@ -199,7 +194,12 @@ Namespace FarPoint.Win.Spread
         Public Property GroupFooterVisible As Boolean
         Public ReadOnly Property GroupBarInfo As New GroupBarInfo
         Public ReadOnly Property GroupInfos As New List(Of GroupInfo)
-        Public ReadOnly Property Models As New SheetModels
+        Public ReadOnly Property Models As New DocumentModels
+
+        Public Class DocumentModels
+            ' The sheet's data model as seen by the grouping code: a GroupDataModel without groups.
+            Public Property Data As Object = New GroupDataModel()
+        End Class
 
         Public Property RowCount As Integer
             Get
