@@ -60,8 +60,7 @@ Namespace DevComponents.DotNetBar
         ' one raises that sub-item's Click. (Its own drop-down can't open from a hidden bar under Mono.)
         Public Sub SetContextMenuEx(control As Object, item As ButtonItem)
             _menu.Items.Clear()
-            For Each s As ToolStripItem In item.SubItems
-                Dim source = s
+            For Each source As ToolStripItem In item.SubItems
                 If source.Available Then _menu.Items.Add(source.Text, source.Image, Sub() source.PerformClick())
             Next
             _menu.Show(Cursor.Position)
