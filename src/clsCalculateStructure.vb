@@ -1,6 +1,6 @@
-' The maker's record structures (pelnodexCalculateStructure.clsCalculateStructure, also imported as
-' cspCalculateStructure): a payment row of sn{yyyy} (snRecord), a card approval row of card (cardRecord)
-' and a medical-home card approval (MediCardRecord). Only the fields the plug-in's files use.
+' The maker's record structures (pelnodexCalculateStructure.clsCalculateStructure): a payment row of
+' sn{yyyy} (snRecord), a card approval row of card (cardRecord) and a medical-home card approval
+' (MediCardRecord). Only the fields the plug-in's files use.
 Namespace Global.pelnodexCalculateStructure
     Public Class clsCalculateStructure
         ''' <summary>One payment (a row of sn{yyyy}, see modCashAuth.snReadFromRs) and its card approval.</summary>

@@ -1,5 +1,4 @@
-' The maker's grid helpers (modComSpread; the files also named it cspModComSpread.modComSpread,
-' pelnodexModComSpread.modComSpread and cspModCommon.modComSpread): one definition, talleRio.modComSpread.
+' The maker's grid helpers (talleRio.modComSpread).
 Public Module modComSpread
     ''' <summary>The cell of row in the column whose header label is label.</summary>
     Public Function CellX(ByVal sheet As FarPoint.Win.Spread.SheetView, ByVal row As Integer, ByVal label As String) As FarPoint.Win.Spread.Cell

@@ -1,4 +1,4 @@
-' The maker's common module (pelnodexModCommon.modCommon; the files also named it cspModCommon.modCommon):
+' The maker's common module (pelnodexModCommon.modCommon):
 ' what the host owns (its open connection and settings records), the SQL helpers, the encryption of
 ' stored identifiers and the fixed-width text helpers of the payment messages. Only what the files use.
 Imports System.IO
