@@ -69,7 +69,7 @@ Public Class clsCashAuth
         End If
         ITInTAuthLayout.inNumber = Jumin
 
-        ITInTAuthLayout.inFS = Chr(28)
+        ITInTAuthLayout.inFS = Chr(COM_FS)
         ' The "000000000" format rounds to a whole number and zero-pads to nine digits, e.g. 15000
         ' gives "000015000". Amounts must be non-negative and below 1,000,000,000 to fit the
         ' nine-character field.
@@ -80,7 +80,7 @@ Public Class clsCashAuth
         ITInTAuthLayout.rnTrader = rnTrader
         ITInTAuthLayout.poMode = ""
         ITInTAuthLayout.poTrack = ""
-        ITInTAuthLayout.poFS = Chr(28)
+        ITInTAuthLayout.poFS = Chr(COM_FS)
         ITInTAuthLayout.smCode = ""
         ITInTAuthLayout.siteID = "BZ"
         ' Hyphens are removed and the two numbers are joined with no separator; the cancel paths
@@ -95,15 +95,15 @@ Public Class clsCashAuth
 
         ' The message is STX, then fixed-width fields in this order, then ETX and CR. The widths
         ' add to 247 characters between STX and ETX, and changing one shifts every later field for
-        ' the receiver. Chr(28) is the ASCII field separator.
-        authStr = Chr(2) + HLeft(ITInTAuthLayout.Gubun, 2, False) + HLeft(ITInTAuthLayout.Site, 10, False) +
+        ' the receiver. COM_FS is the ASCII field separator.
+        authStr = Chr(COM_STX) + HLeft(ITInTAuthLayout.Gubun, 2, False) + HLeft(ITInTAuthLayout.Site, 10, False) +
                   HLeft(ITInTAuthLayout.SiteInfo, 8, False) + HLeft(ITInTAuthLayout.Junmun, 6, False) + HLeft(ITInTAuthLayout.inType, 1, False) +
                   HLeft(ITInTAuthLayout.inMode, 1, False) + HLeft(ITInTAuthLayout.inNumber, 37, False) + HLeft(ITInTAuthLayout.inFS, 1, False) +
                   HLeft(ITInTAuthLayout.inKumak, 9, False) + HLeft(ITInTAuthLayout.vatKumak, 9, False) + HLeft(ITInTAuthLayout.svcKumak, 9, False) +
                   HLeft(ITInTAuthLayout.toKumak, 9, False) + HLeft(ITInTAuthLayout.rnTrader, 1, False) + HLeft(ITInTAuthLayout.poMode, 1, False) +
                   HLeft(ITInTAuthLayout.poTrack, 37, False) + HLeft(ITInTAuthLayout.poFS, 1, False) + HLeft(ITInTAuthLayout.smCode, 6, False) +
                   HLeft(ITInTAuthLayout.siteID, 2, False) + HLeft(ITInTAuthLayout.siteMemo, 30, False) + HLeft(ITInTAuthLayout.Filler, 67, False) +
-                  Chr(3) + vbCr
+                  Chr(COM_ETX) + vbCr
 
 
 
@@ -173,10 +173,10 @@ Public Class clsCashAuth
         '*** VarPtr: 변수의 메모리위치를 Long 형식으로 돌려줍니다.
 
 
-        Dim GC As System.Runtime.InteropServices.GCHandle
-        GC = System.Runtime.InteropServices.GCHandle.Alloc(e, Runtime.InteropServices.GCHandleType.Pinned)
-        VarPtr = GC.AddrOfPinnedObject.ToInt64
-        GC.Free()
+        Dim handle As System.Runtime.InteropServices.GCHandle
+        handle = System.Runtime.InteropServices.GCHandle.Alloc(e, Runtime.InteropServices.GCHandleType.Pinned)
+        VarPtr = handle.AddrOfPinnedObject.ToInt64
+        handle.Free()
     End Function
     ''' <summary>
     ''' Cancels an earlier approval from its number and stored AuthYmd; returns True only on status
@@ -207,7 +207,7 @@ Public Class clsCashAuth
             ITInTCancelLayout.inMode = "K"
         End If
         ITInTCancelLayout.inNumber = Jumin
-        ITInTCancelLayout.inFS = Chr(28)                             '[ 90][ 01][FS            ][EXT 0001]
+        ITInTCancelLayout.inFS = Chr(COM_FS)                             '[ 90][ 01][FS            ][EXT 0001]
         ' The cancel sends the gross amount in both inKumak and toKumak with VAT at zero. The
         ' approval sends net and VAT separately.
         ITInTCancelLayout.inKumak = Format(Kumak + Vat, "000000000")    '[ 91][ 09][금액            ][EXT 0009]
@@ -222,7 +222,7 @@ Public Class clsCashAuth
         ITInTCancelLayout.oldAuthDate = Mid(prevAuthYmd, 3, 6)
         ITInTCancelLayout.poMode = ""
         ITInTCancelLayout.poTrack = ""
-        ITInTCancelLayout.poFS = Chr(28)
+        ITInTCancelLayout.poFS = Chr(COM_FS)
         ITInTCancelLayout.smCode = ""
         ITInTCancelLayout.siteID = "BZ"
         ITInTCancelLayout.siteMemo =
@@ -237,7 +237,7 @@ Public Class clsCashAuth
 
         cancelStr = ""
 
-        cancelStr = Chr(2) + HLeft(ITInTCancelLayout.Gubun, 2, False) + HLeft(ITInTCancelLayout.Site, 10, False) +
+        cancelStr = Chr(COM_STX) + HLeft(ITInTCancelLayout.Gubun, 2, False) + HLeft(ITInTCancelLayout.Site, 10, False) +
                     HLeft(ITInTCancelLayout.SiteInfo, 8, False) + HLeft(ITInTCancelLayout.Junmun, 6, False) + HLeft(ITInTCancelLayout.inType, 1, False) +
                     HLeft(ITInTCancelLayout.inMode, 1, False) + HLeft(ITInTCancelLayout.inNumber, 37, False) + HLeft(ITInTCancelLayout.inFS, 1, False) +
                     HLeft(ITInTCancelLayout.inKumak, 9, False) + HLeft(ITInTCancelLayout.vatKumak, 9, False) + HLeft(ITInTCancelLayout.svcKumak, 9, False) +
@@ -245,7 +245,7 @@ Public Class clsCashAuth
                     HLeft(ITInTCancelLayout.oldpoAuthNumber, 12, False) + HLeft(ITInTCancelLayout.oldAuthDate, 6, False) + HLeft(ITInTCancelLayout.poMode, 1, False) +
                     HLeft(ITInTCancelLayout.poTrack, 37, False) + HLeft(ITInTCancelLayout.poFS, 1, False) + HLeft(ITInTCancelLayout.smCode, 6, False) +
                     HLeft(ITInTCancelLayout.siteID, 2, False) + HLeft(ITInTCancelLayout.siteMemo, 30, False) + HLeft(ITInTCancelLayout.Filler, 61, False) +
-                    HLeft(ITInTCancelLayout.cancelSayu, 2, False) + Chr(3) + vbCr
+                    HLeft(ITInTCancelLayout.cancelSayu, 2, False) + Chr(COM_ETX) + vbCr
 
         Dim RetData As New Text.StringBuilder(2048)
 
@@ -329,7 +329,7 @@ Public Class clsCashAuth
         ' Jumin is appended without HLeft, so its length is not fixed. Every later field shifts by
         ' any difference, so the caller must supply it at the width the network expects.
         ITInTLayout.inNumber2 = Jumin
-        ITInTLayout.inFS = Chr(28)                             '[ 90][ 01][FS            ][EXT 0001]
+        ITInTLayout.inFS = Chr(COM_FS)                             '[ 90][ 01][FS            ][EXT 0001]
         ' Gubun is compared untrimmed here and in the error texts but trimmed elsewhere in this
         ' method. Pass "1" or "2" without spaces, or the amounts and the layout can follow
         ' different branches.
@@ -362,7 +362,7 @@ Public Class clsCashAuth
             ITInTLayout.poMode = "K"
         End If
         ITInTLayout.poTrack = Space(37)
-        ITInTLayout.poFS = Chr(28)
+        ITInTLayout.poFS = Chr(COM_FS)
         ITInTLayout.smCode = Space(6)
         ITInTLayout.siteID = "BZ"
         ' The padding or the cancel reason is appended before HLeft limits the memo to 30. The
@@ -388,17 +388,17 @@ Public Class clsCashAuth
 
 
         If Trim(Gubun) = "1" Then '승인
-            CashStr = Chr(2) + HLeft(ITInTLayout.Gubun, 2, False) + HLeft(ITInTLayout.Site, 10, False) +
+            CashStr = Chr(COM_STX) + HLeft(ITInTLayout.Gubun, 2, False) + HLeft(ITInTLayout.Site, 10, False) +
                       HLeft(ITInTLayout.SiteInfo, 8, False) + HLeft(ITInTLayout.Junmun, 6, False) + HLeft(ITInTLayout.inType, 1, False) +
                       HLeft(ITInTLayout.inMode, 1, False) + ITInTLayout.inNumber2 + HLeft(ITInTLayout.inFS, 1, False) +
                       HLeft(ITInTLayout.inKumak, 9, False) + HLeft(ITInTLayout.vatKumak, 9, False) + HLeft(ITInTLayout.svcKumak, 9, False) +
                       HLeft(ITInTLayout.toKumak, 9, False) + HLeft(ITInTLayout.rnTrader, 1, False) + HLeft(ITInTLayout.poMode, 1, False) +
                       HLeft(ITInTLayout.poTrack, 37, False) + HLeft(ITInTLayout.poFS, 1, False) + HLeft(ITInTLayout.smCode, 6, False) +
                       HLeft(ITInTLayout.siteID, 2, False) + HLeft(ITInTLayout.siteMemo, 30, False) + HLeft(ITInTLayout.KAuthFiller, 67, False) +
-                      Chr(3) + vbCr
+                      Chr(COM_ETX) + vbCr
 
         Else '취소 승인
-            CashStr = Chr(2) + HLeft(ITInTLayout.Gubun, 2, False) + HLeft(ITInTLayout.Site, 10, False) +
+            CashStr = Chr(COM_STX) + HLeft(ITInTLayout.Gubun, 2, False) + HLeft(ITInTLayout.Site, 10, False) +
                       HLeft(ITInTLayout.SiteInfo, 8, False) + HLeft(ITInTLayout.Junmun, 6, False) + HLeft(ITInTLayout.inType, 1, False) +
                       HLeft(ITInTLayout.inMode, 1, False) + ITInTLayout.inNumber2 + HLeft(ITInTLayout.inFS, 1, False) +
                       HLeft(ITInTLayout.inKumak, 9, False) + HLeft(ITInTLayout.vatKumak, 9, False) + HLeft(ITInTLayout.svcKumak, 9, False) +
@@ -406,7 +406,7 @@ Public Class clsCashAuth
                       HLeft(ITInTLayout.oldpoAuthNumber, 12, False) + HLeft(ITInTLayout.oldAuthDate, 6, False) + HLeft(ITInTLayout.poMode, 1, False) +
                       HLeft(ITInTLayout.poTrack, 37, False) + HLeft(ITInTLayout.poFS, 1, False) + HLeft(ITInTLayout.smCode, 6, False) +
                       HLeft(ITInTLayout.siteID, 2, False) + HLeft(ITInTLayout.siteMemo, 30, False) + HLeft(ITInTLayout.KCancelFiller, 63, False) +
-                      Chr(3) + vbCr
+                      Chr(COM_ETX) + vbCr
 
         End If
         If Trim(Gubun) = "1" Then '승인
