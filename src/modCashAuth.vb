@@ -337,17 +337,11 @@ Module modCashAuth
 
 
     Public Function Koces_CashAuth(strKSNET As String, ByRef KSNETCash As KSNETCashRes) As Integer
-        Dim sh As Integer
-
-        sh = KSNETCashAuthRequest(strKSNET, KSNETCash)
-        Return sh
+        Return KSNETCashAuthRequest(strKSNET, KSNETCash)
     End Function
 
     Public Function Koces_CashCancelAuth(strKSNET As String, ByRef KSNETCash As KSNETCashRes) As Integer
-        Dim ch As Integer
-
-        ch = KSNETCashCancelRequest(strKSNET, KSNETCash)
-        Return ch
+        Return KSNETCashCancelRequest(strKSNET, KSNETCash)
     End Function
 
     Public Sub SetCashLogFile(LogPath As String, LogFile As String, FileNo As Integer)
@@ -736,7 +730,7 @@ Module modCashAuth
         Dim TableName As String
         Dim TableName2 As String
         Dim Neyong As String = ""
-        Dim SiksaiBunhal As String
+        Dim sinbunNum As String
 
         TableName = "sn" & Left(snYmd, 4)
         TableName2 = "snlog" & Left(snYmd, 4)
@@ -813,12 +807,12 @@ Module modCashAuth
 
         If UCase(Del) = "D" Then Gubun = "D"
 
-        SiksaiBunhal = pelnodexModCommon.modCommon.GetStr(Trim(dr2("sn_sinbunnum") & ""), 0)
-        If Trim(SiksaiBunhal) <> "" Then
-            SiksaiBunhal = DecryptValue(SiksaiBunhal, Trim(dr2("sn_enctype") & ""))
+        sinbunNum = pelnodexModCommon.modCommon.GetStr(Trim(dr2("sn_sinbunnum") & ""), 0)
+        If Trim(sinbunNum) <> "" Then
+            sinbunNum = DecryptValue(sinbunNum, Trim(dr2("sn_enctype") & ""))
         End If
 
-        Dim v() As Object = {TableName2, Gubun, dr2("sn_saup"), dr2("sn_weibgu"), dr2("sn_ymd"), dr2("sn_number"), dr2("sn_chart"), dr2("sn_yuhyung"), dr2("sn_sunapgu"), dr2("sn_magamgu"), dr2("sn_jinchal"), dr2("sn_cash"), dr2("sn_card"), dr2("sn_misukumak"), dr2("sn_misusayu"), dr2("sn_dckumak"), dr2("sn_dcsayu"), dr2("sn_hbymd"), dr2("sn_hbkumak"), dr2("sn_hbsayu"), dr2("sn_fymd"), dr2("sn_lymd"), dr2("sn_wonsunapkumak"), dr2("sn_misutot"), dr2("sn_time"), dr2("sn_chongkumak"), dr2("sn_chungkumak"), dr2("sn_boninkumak"), dr2("sn_bigupkumak"), dr2("sn_memoment"), dr2("sn_username"), dr2("sn_cashyongkumak"), dr2("sn_cashyonggubun"), Encryptsql(SiksaiBunhal), dr2("sn_cashyongnum"), dr2("sn_jangkumak"), dr2("sn_daebulkumak"), dr2("sn_sanghankumak"), dr2("sn_all100"), dr2("sn_chong"), dr2("sn_bchung"), dr2("sn_achong"), dr2("sn_bchong"), dr2("sn_tongYN"), dr2("sn_tongjang"), dr2("sn_jymd"), dr2("sn_jauto"), dr2("sn_chamgo"), dr2("sn_auto"), dr2("sn_suname"), dr2("sn_kwamok"), dr2("sn_gonghyu"), dr2("sn_bscode"), dr2("sn_kicash"), dr2("sn_kicashyong"), dr2("sn_kicard"), dr2("sn_kidc"), dr2("sn_kihb"), dr2("sn_etc1"), dr2("sn_etc2"), dr2("sn_drugmargin"), dr2("sn_schong"), dr2("sn_etc3"), dr2("sn_etc4"), dr2("sn_etc5"), USERNAME, Neyong, COMNAME, WSREC.Setup237}
+        Dim v() As Object = {TableName2, Gubun, dr2("sn_saup"), dr2("sn_weibgu"), dr2("sn_ymd"), dr2("sn_number"), dr2("sn_chart"), dr2("sn_yuhyung"), dr2("sn_sunapgu"), dr2("sn_magamgu"), dr2("sn_jinchal"), dr2("sn_cash"), dr2("sn_card"), dr2("sn_misukumak"), dr2("sn_misusayu"), dr2("sn_dckumak"), dr2("sn_dcsayu"), dr2("sn_hbymd"), dr2("sn_hbkumak"), dr2("sn_hbsayu"), dr2("sn_fymd"), dr2("sn_lymd"), dr2("sn_wonsunapkumak"), dr2("sn_misutot"), dr2("sn_time"), dr2("sn_chongkumak"), dr2("sn_chungkumak"), dr2("sn_boninkumak"), dr2("sn_bigupkumak"), dr2("sn_memoment"), dr2("sn_username"), dr2("sn_cashyongkumak"), dr2("sn_cashyonggubun"), Encryptsql(sinbunNum), dr2("sn_cashyongnum"), dr2("sn_jangkumak"), dr2("sn_daebulkumak"), dr2("sn_sanghankumak"), dr2("sn_all100"), dr2("sn_chong"), dr2("sn_bchung"), dr2("sn_achong"), dr2("sn_bchong"), dr2("sn_tongYN"), dr2("sn_tongjang"), dr2("sn_jymd"), dr2("sn_jauto"), dr2("sn_chamgo"), dr2("sn_auto"), dr2("sn_suname"), dr2("sn_kwamok"), dr2("sn_gonghyu"), dr2("sn_bscode"), dr2("sn_kicash"), dr2("sn_kicashyong"), dr2("sn_kicard"), dr2("sn_kidc"), dr2("sn_kihb"), dr2("sn_etc1"), dr2("sn_etc2"), dr2("sn_drugmargin"), dr2("sn_schong"), dr2("sn_etc3"), dr2("sn_etc4"), dr2("sn_etc5"), USERNAME, Neyong, COMNAME, WSREC.Setup237}
         sSql = String.Format(ControlChars.CrLf + "                REPLACE {0} SET" + ControlChars.CrLf + "                  sn_gubun = @p1" + ControlChars.CrLf + "                , sn_saup = @p2" + ControlChars.CrLf + "                , sn_weibgu = @p3" + ControlChars.CrLf + "                , sn_ymd = @p4" + ControlChars.CrLf + "                , sn_number = @p5" + ControlChars.CrLf + "                , sn_chart = @p6" + ControlChars.CrLf + "                , sn_yuhyung = @p7" + ControlChars.CrLf + "                , sn_sunapgu = @p8" + ControlChars.CrLf + "                , sn_magamgu = @p9" + ControlChars.CrLf + "                , sn_jinchal = @p10" + ControlChars.CrLf + "                , sn_cash = @p11" + ControlChars.CrLf + "                , sn_card = @p12" + ControlChars.CrLf + "                , sn_misukumak = @p13" + ControlChars.CrLf + "                , sn_misusayu = @p14" + ControlChars.CrLf + "                , sn_dckumak = @p15" + ControlChars.CrLf + "                , sn_dcsayu = @p16" + ControlChars.CrLf + "                , sn_hbymd = @p17" + ControlChars.CrLf + "                , sn_hbkumak = @p18" + ControlChars.CrLf + "                , sn_hbsayu = @p19" + ControlChars.CrLf + "                , sn_fymd = @p20" + ControlChars.CrLf + "                , sn_lymd = @p21" + ControlChars.CrLf + "                , sn_wonsunapkumak = @p22" + ControlChars.CrLf + "                , sn_misutot = @p23" + ControlChars.CrLf + "                , sn_time = @p24" + ControlChars.CrLf + "                , sn_chongkumak = @p25" + ControlChars.CrLf + "                , sn_chungkumak = @p26" + ControlChars.CrLf + "                , sn_boninkumak = @p27" + ControlChars.CrLf + "                , sn_bigupkumak = @p28" + ControlChars.CrLf + "                , sn_memoment = @p29" + ControlChars.CrLf + "                , sn_username = @p30" + ControlChars.CrLf + "                , sn_cashyongkumak = @p31" + ControlChars.CrLf + "                , sn_cashyonggubun = @p32" + ControlChars.CrLf + "                , sn_sinbunnum = {33}" + ControlChars.CrLf + "                , sn_cashyongnum = @p34" + ControlChars.CrLf + "                , sn_jangkumak = @p35" + ControlChars.CrLf + "                , sn_daebulkumak = @p36" + ControlChars.CrLf + "                , sn_sanghankumak = @p37" + ControlChars.CrLf + "                , sn_all100 = @p38" + ControlChars.CrLf + "                , sn_chong = @p39" + ControlChars.CrLf + "                , sn_bchung = @p40" + ControlChars.CrLf + "                , sn_achong = @p41" + ControlChars.CrLf + "                , sn_bchong = @p42" + ControlChars.CrLf + "                , sn_tongYN = @p43" + ControlChars.CrLf + "                , sn_tongjang = @p44" + ControlChars.CrLf + "                , sn_jymd = @p45" + ControlChars.CrLf + "                , sn_jauto = @p46" + ControlChars.CrLf + "                , sn_chamgo = @p47" + ControlChars.CrLf + "                , sn_auto = @p48" + ControlChars.CrLf + "                , sn_suname = @p49" + ControlChars.CrLf + "                , sn_kwamok = @p50" + ControlChars.CrLf + "                , sn_gonghyu = @p51" + ControlChars.CrLf + "                , sn_bscode = @p52" + ControlChars.CrLf + "                , sn_kicash = @p53" + ControlChars.CrLf + "                , sn_kicashyong = @p54" + ControlChars.CrLf + "                , sn_kicard = @p55" + ControlChars.CrLf + "                , sn_kidc = @p56" + ControlChars.CrLf + "                , sn_kihb = @p57" + ControlChars.CrLf + "                , sn_etc1 = @p58" + ControlChars.CrLf + "                , sn_etc2 = @p59" + ControlChars.CrLf + "                , sn_drugmargin = @p60" + ControlChars.CrLf + "                , sn_schong = @p61" + ControlChars.CrLf + "                , sn_etc3 = @p62" + ControlChars.CrLf + "                , sn_etc4 = @p63" + ControlChars.CrLf + "                , sn_etc5 = @p64" + ControlChars.CrLf + "                , sn_dcdate = DATE_FORMAT(now(),'%Y%m%d%H%i%s')" + ControlChars.CrLf + "                , sn_dcuser = @p65" + ControlChars.CrLf + "                , sn_etc6 = @p66" + ControlChars.CrLf + "                , sn_etc7 = @p67" + ControlChars.CrLf + "                , sn_enctype = @p68", v)
         Call My_EXECUTE(myCon, sSql, WSREC.DBDir, v)
 
