@@ -147,15 +147,15 @@ Public Class frmAuthIns
     End Function
     Private Function ChkNumeric(ByVal No As String) As String
         Dim WSRET As String
-        Dim ChartNo As Integer
+        Dim i As Integer
 
         WSRET = ""
 
-        For ChartNo = 1 To Len(No)
-            If IsNumeric(Mid(No, ChartNo, 1)) Then
-                WSRET = WSRET & Mid(No, ChartNo, 1)
+        For i = 1 To Len(No)
+            If IsNumeric(Mid(No, i, 1)) Then
+                WSRET = WSRET & Mid(No, i, 1)
             End If
-        Next ChartNo
+        Next i
 
         Return WSRET
 
@@ -175,7 +175,7 @@ Public Class frmAuthIns
     End Sub
 
     Private Sub txt_Chart_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_Chart.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
 
             If Trim(txt_Chart.Text) <> "" Then
                 ' A numeric chart is padded to 8 digits, so "123" becomes "00000123", before the lookup so
@@ -217,7 +217,7 @@ Public Class frmAuthIns
     End Sub
 
     Private Sub txt_Kumak_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_Kumak.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
 
             ' Format "#,###" turns 15000 into "15,000" and 0 into "". Save strips the commas
             ' again.
