@@ -10,24 +10,24 @@ Partial Public Class frmCashList
 	Private Sub oneAuthCancel(Row As Integer)
 		
 		Dim Orgjumin As String
-        Dim CashAmt As Integer
+        Dim cCancel As Integer
 		Dim Okymd As String
-        Dim sunjumin As String
+        Dim prevAuthNum As String
         Dim Ret As Boolean
-        Dim kocesAuthNo As String = ""
-        Dim kocesAuthDate As String = ""
-        Dim kocesCId As String = ""
+        Dim authNum As String = ""
+        Dim authYmd As String = ""
+        Dim resCode As String = ""
 		
 		Dim Sqlstr As String
 		Dim sSQL As String
         Dim CancelRsn As String
 
-		Dim e As New CashRecord
+		Dim cashR As CashRecord
 
-        e = CType(spr_Cashlist1.Sheets(0).Rows(Row).Tag, CashRecord)
+        cashR = CType(spr_Cashlist1.Sheets(0).Rows(Row).Tag, CashRecord)
 
-        If (IsNumeric(Trim(e.Number))) Then
-            If e.Cancel = "0" Then				
+        If (IsNumeric(Trim(cashR.Number))) Then
+            If cashR.Cancel = "0" Then				
                 CancelRsn = InputBox("현금영수증 취소사유를 입력하세요.!!" + vbCrLf + vbCrLf +
                                                 vbTab + "1. 거래취소" + vbCrLf +
                                                 vbTab + "2. 오류발급" + vbCrLf +
@@ -40,34 +40,34 @@ Partial Public Class frmCashList
 					Exit Sub
 				End If
 
-				Orgjumin = DecryptValue(e.Jumin, e.Enctype)
+				Orgjumin = DecryptValue(cashR.Jumin, cashR.Enctype)
 				
 				If Trim(Orgjumin) <> "" Then						
-                    sunjumin = e.AuthNum
-                    Okymd = e.Okymd
+                    prevAuthNum = cashR.AuthNum
+                    Okymd = cashR.Okymd
 					
-                    CashAmt = 1
-                    Dim ErrCode As String = Nothing
-                    Dim CAAs As New clsCashAuth
+                    cCancel = 1
+                    Dim ErrMsg As String = Nothing
+                    Dim cashAuth As New clsCashAuth
 
-                    Select Case e.VanGu
+                    Select Case cashR.VanGu
                         Case "4"
-                            Ret = CAAs.KOCESCashAuthCancel("2", e.Saup, Orgjumin, e.Kumak, e.Vat, e.Svckumak, kocesAuthNo, kocesAuthDate, kocesCId, e.Etc3, e.Etc4, False,
-                                                              sunjumin, Okymd, CancelRsn, ErrCode)
+                            Ret = cashAuth.KOCESCashAuthCancel("2", cashR.Saup, Orgjumin, cashR.Kumak, cashR.Vat, cashR.Svckumak, authNum, authYmd, resCode, cashR.Etc3, cashR.Etc4, False,
+                                                              prevAuthNum, Okymd, CancelRsn, ErrMsg)
 
                         Case "2"
-                            Ret = CAAs.ITInTCashCancel(e.Saup, "", Orgjumin, e.Kumak, CashAmt, e.Vat, e.Svckumak, kocesAuthNo, kocesAuthDate, kocesCId, e.Etc3, e.Etc4, sunjumin, Okymd, False, CancelRsn, ErrCode)
+                            Ret = cashAuth.ITInTCashCancel(cashR.Saup, "", Orgjumin, cashR.Kumak, cCancel, cashR.Vat, cashR.Svckumak, authNum, authYmd, resCode, cashR.Etc3, cashR.Etc4, prevAuthNum, Okymd, False, CancelRsn, ErrMsg)
                         Case "5"
-                            Dim encd As String = "4"
+                            Dim processKind As String = "4"
 
                             ' 홈택스
                             Dim sendCodeData As String = ""
 
-                            Ret = CAAs.NPCashAuthCancel(e.Saup, encd, e.Kumak, e.Vat, 0, Orgjumin, e.Etc3, e.AuthNum, e.Okymd, ErrCode, sendCodeData, sunjumin)
+                            Ret = cashAuth.NPCashAuthCancel(cashR.Saup, processKind, cashR.Kumak, cashR.Vat, 0, Orgjumin, cashR.Etc3, cashR.AuthNum, cashR.Okymd, ErrMsg, sendCodeData, prevAuthNum)
                             If Ret = True Then
                                 Dim tmpData As String() = Split(sendCodeData, "|")
-                                kocesAuthNo = tmpData(1)
-                                kocesAuthDate = tmpData(2)
+                                authNum = tmpData(1)
+                                authYmd = tmpData(2)
                             End If
 
                     End Select
@@ -77,15 +77,15 @@ Partial Public Class frmCashList
 						
                         Sqlstr = " SELECT  ca_number, ca_etc1, ca_etc2  FROM  cash "
                         Sqlstr = Sqlstr + vbCrLf + " WHERE ca_gubun =  '0'  "
-                        Sqlstr = Sqlstr & vbCrLf & " AND ca_number = " & e.Number & " "
-                        Sqlstr = Sqlstr & vbCrLf & " AND ca_chart = '" & e.Chart & "' "
-                        Sqlstr = Sqlstr & vbCrLf & " AND ca_jinchal = '" & e.Jinchal & "' "
-                        Sqlstr = Sqlstr & vbCrLf & " AND ca_saup = '" & e.Saup & "' "
-                        Sqlstr = Sqlstr & vbCrLf & " AND ca_yuhyung = '" & e.Yuhyung & "' "
-                        Sqlstr = Sqlstr & vbCrLf & " AND ca_weibgu = '" & e.Weibgu & "' "
+                        Sqlstr = Sqlstr & vbCrLf & " AND ca_number = " & cashR.Number & " "
+                        Sqlstr = Sqlstr & vbCrLf & " AND ca_chart = '" & cashR.Chart & "' "
+                        Sqlstr = Sqlstr & vbCrLf & " AND ca_jinchal = '" & cashR.Jinchal & "' "
+                        Sqlstr = Sqlstr & vbCrLf & " AND ca_saup = '" & cashR.Saup & "' "
+                        Sqlstr = Sqlstr & vbCrLf & " AND ca_yuhyung = '" & cashR.Yuhyung & "' "
+                        Sqlstr = Sqlstr & vbCrLf & " AND ca_weibgu = '" & cashR.Weibgu & "' "
                         Sqlstr = Sqlstr + vbCrLf + " AND ca_cancel = '0' "
-                        Sqlstr = Sqlstr & vbCrLf & " AND ca_sunapgu = '" & e.Sunapgu & "' "
-                        Sqlstr = Sqlstr & vbCrLf & " AND ca_authnum = '" & sunjumin & "' "
+                        Sqlstr = Sqlstr & vbCrLf & " AND ca_sunapgu = '" & cashR.Sunapgu & "' "
+                        Sqlstr = Sqlstr & vbCrLf & " AND ca_authnum = '" & prevAuthNum & "' "
                         If My_SELECT(myCon, Sqlstr, "").Rows.Count > 0 Then
 
 
@@ -93,26 +93,26 @@ Partial Public Class frmCashList
                             sSQL = sSQL + vbCrLf + " ( ca_gubun, ca_ymd, ca_number, ca_cancel, ca_sunapgu, ca_saup, ca_weibgu, ca_chart, ca_yuhyung, ca_jinchal, ca_suname, ca_jumin, ca_cash, ca_okymd, ca_authnum, ca_kumak, ca_vat, "
                             sSQL = sSQL + vbCrLf + " ca_svckumak, ca_cardno, ca_endterm, ca_allot, ca_cardpass, ca_prevauthnum, ca_prevokymd, ca_ptcardcd, ca_ptcardno, ca_username, ca_etc1, ca_etc2, ca_etc3, ca_etc4, ca_etc5, ca_vangu, ca_enctype ) "
                             sSQL = sSQL + vbCrLf + " VALUES ( "
-                            sSQL = sSQL & vbCrLf & " '0', '" & e.Ymd & "', " & e.Number & ", '1', '" & e.Sunapgu & "', '" & e.Saup & "', "
-                            sSQL = sSQL & "'" & e.Weibgu & "', '" & e.Chart & "', '" & e.Yuhyung & "', '" & e.Jinchal & "', @p0, "
-                            sSQL = sSQL & vbCrLf & " " & Encryptsql(Orgjumin) & ", " & e.Cash & ", '" & kocesAuthDate & "', '" & kocesAuthNo & "', " & e.Kumak & ", " & e.Vat & ", " & e.Svckumak & ", '', '', '', '', "
-                            sSQL = sSQL & "'" & sunjumin & "', "
-                            sSQL = sSQL & vbCrLf & " '" & Okymd & "', '', '', '" & cUsrR.ID & "', '" & e.Etc1 & "', '" & e.Etc2 & "', " _
-                                        & " '" & e.Etc3 & "' , '" & e.Etc4 & "', '" & e.Etc5 & "', '" & e.VanGu & "', '" & e.Enctype & "'  ) "
-                            My_EXECUTE(myCon, sSQL, "", e.Suname)
+                            sSQL = sSQL & vbCrLf & " '0', '" & cashR.Ymd & "', " & cashR.Number & ", '1', '" & cashR.Sunapgu & "', '" & cashR.Saup & "', "
+                            sSQL = sSQL & "'" & cashR.Weibgu & "', '" & cashR.Chart & "', '" & cashR.Yuhyung & "', '" & cashR.Jinchal & "', @p0, "
+                            sSQL = sSQL & vbCrLf & " " & Encryptsql(Orgjumin) & ", " & cashR.Cash & ", '" & authYmd & "', '" & authNum & "', " & cashR.Kumak & ", " & cashR.Vat & ", " & cashR.Svckumak & ", '', '', '', '', "
+                            sSQL = sSQL & "'" & prevAuthNum & "', "
+                            sSQL = sSQL & vbCrLf & " '" & Okymd & "', '', '', '" & cUsrR.ID & "', '" & cashR.Etc1 & "', '" & cashR.Etc2 & "', " _
+                                        & " '" & cashR.Etc3 & "' , '" & cashR.Etc4 & "', '" & cashR.Etc5 & "', '" & cashR.VanGu & "', '" & cashR.Enctype & "'  ) "
+                            My_EXECUTE(myCon, sSQL, "", cashR.Suname)
 
                             sSQL = " UPDATE cash SET "
                             sSQL = sSQL + vbCrLf + " ca_cancel = '2' "
                             sSQL = sSQL + vbCrLf + " WHERE ca_gubun = '0'"
-                            sSQL = sSQL & vbCrLf & " AND ca_number = " & e.Number & " "
+                            sSQL = sSQL & vbCrLf & " AND ca_number = " & cashR.Number & " "
                             sSQL = sSQL + vbCrLf + " AND ca_cancel = '0' "
-                            sSQL = sSQL & vbCrLf & " AND ca_Saup = '" & e.Saup & "' "
-                            sSQL = sSQL & vbCrLf & " AND ca_Chart = '" & e.Chart & "' "
-                            sSQL = sSQL & vbCrLf & " AND ca_Weibgu = '" & e.Weibgu & "' "
-                            sSQL = sSQL & vbCrLf & " AND ca_Yuhyung = '" & e.Yuhyung & "' "
-                            sSQL = sSQL & vbCrLf & " AND ca_authnum = '" & sunjumin & "' "
-                            sSQL = sSQL & vbCrLf & " AND ca_etc1 = '" & e.Etc1 & "' "
-                            sSQL = sSQL & vbCrLf & " AND ca_etc2 = '" & e.Etc2 & "' "
+                            sSQL = sSQL & vbCrLf & " AND ca_Saup = '" & cashR.Saup & "' "
+                            sSQL = sSQL & vbCrLf & " AND ca_Chart = '" & cashR.Chart & "' "
+                            sSQL = sSQL & vbCrLf & " AND ca_Weibgu = '" & cashR.Weibgu & "' "
+                            sSQL = sSQL & vbCrLf & " AND ca_Yuhyung = '" & cashR.Yuhyung & "' "
+                            sSQL = sSQL & vbCrLf & " AND ca_authnum = '" & prevAuthNum & "' "
+                            sSQL = sSQL & vbCrLf & " AND ca_etc1 = '" & cashR.Etc1 & "' "
+                            sSQL = sSQL & vbCrLf & " AND ca_etc2 = '" & cashR.Etc2 & "' "
                             My_EXECUTE(myCon, sSQL, "")
 
                             sSQL = " REPLACE INTO cashlog "
@@ -120,34 +120,34 @@ Partial Public Class frmCashList
                             sSQL = sSQL + vbCrLf + " ca_kumak, ca_vat, ca_svckumak, ca_cardno, ca_endterm, ca_allot, ca_cardpass, ca_prevauthnum, ca_prevokymd, ca_ptcardcd, ca_ptcardno, ca_username, ca_etc1, ca_etc2, ca_etc3, "
                             sSQL = sSQL + vbCrLf + " ca_etc4, ca_etc5, ca_sysdate, ca_comname, ca_enctype ) "
                             sSQL = sSQL + vbCrLf + " VALUES ( "
-                            sSQL = sSQL & vbCrLf & " '" & e.VanGu & "', '0', '" & e.Ymd & "', " & e.Number & ", '" & CashAmt & "', '" & e.Sunapgu & "', '" & e.Saup & "', "
-                            sSQL = sSQL & "'" & e.Weibgu & "', '" & e.Chart & "', '" & e.Yuhyung & "', "
-                            sSQL = sSQL & vbCrLf & " '" & e.Jinchal & "', @p0, " & Encryptsql(Orgjumin) & ", " & e.Cash & ", '" & kocesAuthDate & "', '" & kocesAuthNo & "', " & e.Kumak & ", " & e.Vat & ", " & e.Svckumak & ", '', '', '', '', "
-                            sSQL = sSQL & vbCrLf & " '" & sunjumin & "', "
-                            sSQL = sSQL & "'" & Okymd & "', '', '', '" & cUsrR.ID & "', '" & e.Etc1 & "', '" & e.Etc2 & "', '" & e.Etc3 & "', '"
-                            sSQL = sSQL & e.Etc4 & "', '" & e.Etc5 & "', DATE_FORMAT(NOW(), '%Y%m%d%H%i%S'), '" & COMNAME & "', '" & e.Enctype & "' ) "
-                            My_EXECUTE(myCon, sSQL, "", e.Suname)
+                            sSQL = sSQL & vbCrLf & " '" & cashR.VanGu & "', '0', '" & cashR.Ymd & "', " & cashR.Number & ", '" & cCancel & "', '" & cashR.Sunapgu & "', '" & cashR.Saup & "', "
+                            sSQL = sSQL & "'" & cashR.Weibgu & "', '" & cashR.Chart & "', '" & cashR.Yuhyung & "', "
+                            sSQL = sSQL & vbCrLf & " '" & cashR.Jinchal & "', @p0, " & Encryptsql(Orgjumin) & ", " & cashR.Cash & ", '" & authYmd & "', '" & authNum & "', " & cashR.Kumak & ", " & cashR.Vat & ", " & cashR.Svckumak & ", '', '', '', '', "
+                            sSQL = sSQL & vbCrLf & " '" & prevAuthNum & "', "
+                            sSQL = sSQL & "'" & Okymd & "', '', '', '" & cUsrR.ID & "', '" & cashR.Etc1 & "', '" & cashR.Etc2 & "', '" & cashR.Etc3 & "', '"
+                            sSQL = sSQL & cashR.Etc4 & "', '" & cashR.Etc5 & "', DATE_FORMAT(NOW(), '%Y%m%d%H%i%S'), '" & COMNAME & "', '" & cashR.Enctype & "' ) "
+                            My_EXECUTE(myCon, sSQL, "", cashR.Suname)
                         End If
 
-                        sSQL = " UPDATE sn" & Strings.Left(e.Ymd, 4) & " SET "
-                        sSQL = sSQL & vbCrLf & " sn_cash = sn_cash + " & e.Cash & ", "
+                        sSQL = " UPDATE sn" & Strings.Left(cashR.Ymd, 4) & " SET "
+                        sSQL = sSQL & vbCrLf & " sn_cash = sn_cash + " & cashR.Cash & ", "
                         sSQL += vbCrLf + " sn_cashyongkumak = 0, "
                         sSQL += vbCrLf + " sn_cashyongnum = '', "
                         sSQL = sSQL & vbCrLf & " sn_sinbunnum = " & Encryptsql("") & "  "
-                        sSQL = sSQL & vbCrLf & " WHERE sn_saup = '" & e.Saup & "' "
-                        sSQL = sSQL & vbCrLf & " AND sn_weibgu = '" & e.Weibgu & "' "
-                        sSQL = sSQL & vbCrLf & " AND sn_chart = '" & e.Chart & "' "
-                        sSQL = sSQL & vbCrLf & " AND sn_yuhyung = '" & e.Yuhyung & "' "
-                        If (UCase(Trim(WKSREC(e.Saup).kSetup10)) = "M" Or UCase(Trim(WKSREC(e.Saup).kSetup28)) = "Y") And Trim(e.Weibgu) = "2" Then
-                            sSQL = sSQL & vbCrLf & " AND sn_jinchal = '" & e.Jinchal & "' "
+                        sSQL = sSQL & vbCrLf & " WHERE sn_saup = '" & cashR.Saup & "' "
+                        sSQL = sSQL & vbCrLf & " AND sn_weibgu = '" & cashR.Weibgu & "' "
+                        sSQL = sSQL & vbCrLf & " AND sn_chart = '" & cashR.Chart & "' "
+                        sSQL = sSQL & vbCrLf & " AND sn_yuhyung = '" & cashR.Yuhyung & "' "
+                        If (UCase(Trim(WKSREC(cashR.Saup).kSetup10)) = "M" Or UCase(Trim(WKSREC(cashR.Saup).kSetup28)) = "Y") And Trim(cashR.Weibgu) = "2" Then
+                            sSQL = sSQL & vbCrLf & " AND sn_jinchal = '" & cashR.Jinchal & "' "
                         End If
-                        sSQL = sSQL & vbCrLf & " AND sn_sunapgu =  '" & e.Sunapgu & "'  "
-                        sSQL = sSQL & vbCrLf & " AND sn_number = " & e.Number & " "
+                        sSQL = sSQL & vbCrLf & " AND sn_sunapgu =  '" & cashR.Sunapgu & "'  "
+                        sSQL = sSQL & vbCrLf & " AND sn_number = " & cashR.Number & " "
 
                         My_EXECUTE(myCon, sSQL, "")
                     Else
-                        If ErrCode <> "" Then
-                            MsgBox(ErrCode)
+                        If ErrMsg <> "" Then
+                            MsgBox(ErrMsg)
                         End If
                     End If
 				End If					
@@ -162,12 +162,12 @@ Partial Public Class frmCashList
 
         Dim updateSql As String
 
-        Dim e As New MediCardRecord
-        e = CType(spr_MHCardlist1.Sheets(0).Rows(row).Tag, MediCardRecord)
+        Dim mediCardR As MediCardRecord
+        mediCardR = CType(spr_MHCardlist1.Sheets(0).Rows(row).Tag, MediCardRecord)
 
-        Dim cCancel As Object = DllReflection("cspMediHome.dll", "clsMedihome")
+        Dim mediHome As Object = DllReflection("cspMediHome.dll", "clsMedihome")
 
-        MediRes = cCancel.MediCardCancelRequest(e)
+        MediRes = mediHome.MediCardCancelRequest(mediCardR)
         MediResData = Split(MediRes, "/")
 
         If (MediResData(0) <> "") Then
@@ -180,7 +180,7 @@ Partial Public Class frmCashList
             Dim cancelSn As Object = DllReflection("cspAccounting.dll", "clsMediCancel")
 
             ' MediCard결재정보를 삭제해줘야 한다.
-            If cancelSn.snDeleteRequest(MediResData(2), e.Ymd) = True Then
+            If cancelSn.snDeleteRequest(MediResData(2), mediCardR.Ymd) = True Then
                 Msg("결제취소가 완료되었습니다.")
             Else
                 Msg("결제취소를 실패하였습니다.")
@@ -220,7 +220,7 @@ Partial Public Class frmCashList
 					Else
 						Select Case e.Column
 							Case 0
-								.Cells(e.Row, 0).Value = CBool(If(CBool(.Cells(e.Row, 0).Value), 0, 1))
+								.Cells(e.Row, 0).Value = Not CBool(.Cells(e.Row, 0).Value)
 
 
 						End Select

@@ -29,8 +29,6 @@ Partial Public Class frmCashList
         Dim getCnt As Integer = 0
         Dim Jumin As String
 
-        Dim GetTotal As New RefArgAction(Of ListSumRecord)(Sub(ByRef total As ListSumRecord) DayGoInsert(ListSumT, total))
-
         '-----------------------------------------------------------------------------------------------
         '   진행바 초기화
         '-----------------------------------------------------------------------------------------------
@@ -102,10 +100,10 @@ Partial Public Class frmCashList
                         If Not TItem_Pre.Ymd Is Nothing Then
                             If Not TItem_Pre.Ymd = TItem.Ymd Then
                                 ' Inserting the subtotal at iRow also advances iRow, so the
-                                ' current receipt lands below the previous day's summary. GetTotal
-                                ' runs once per finished day, before ListSumT is replaced.
+                                ' current receipt lands below the previous day's summary. The day's sums
+                                ' go into the total once per finished day, before ListSumT is replaced.
                                 SpreadSumInsert(1, spr_Cashlist1, ListSumT, iRow)
-                                GetTotal(ListSumTotal)
+                                DayGoInsert(ListSumT, ListSumTotal)
                                 ListSumT = New ListSumRecord
                             End If
                         End If
@@ -180,8 +178,8 @@ Partial Public Class frmCashList
                     Next
 
                     ' The last day never meets a date change, so its subtotal is totalled and
-                    ' inserted here. GetTotal must run before the grand-total row is written.
-                    GetTotal(ListSumTotal)
+                    ' inserted here, before the grand-total row is written.
+                    DayGoInsert(ListSumT, ListSumTotal)
                     ' Equal dates in adjacent rows of column 0 show as one merged cell per day.
                     spr_Cashlist1.Sheets(0).SetColumnMerge(0, FarPoint.Win.Spread.Model.MergePolicy.Always)
                     SpreadSumInsert(1, spr_Cashlist1, ListSumT, iRow)

@@ -96,17 +96,17 @@ Partial Public Class frmCashList
 
     Private Sub txt_code_KeyDown(sender As Object, e As KeyEventArgs) Handles txt_code.KeyDown
         Dim clsSeek As Object
-        Dim sChasu As String
+        Dim sChart As String
         Dim sSuname As String
 
         clsSeek = DllReflection("cspSeek.dll", "clsSeek")
         ' Numeric input is zero-padded to eight digits, so "123" becomes "00000123". Other input
         ' is kept as typed.
-        sChasu = If(IsNumeric(txt_code.Text), Format(Val(txt_code.Text), "00000000"), txt_code.Text)
+        sChart = If(IsNumeric(txt_code.Text), Format(Val(txt_code.Text), "00000000"), txt_code.Text)
         If e.KeyCode = Keys.Enter Then
-            sSuname = cSunameSeek(sChasu, "")
+            sSuname = cSunameSeek(sChart, "")
             If Trim(sSuname) <> "" Then
-                txt_code.Text = sChasu
+                txt_code.Text = sChart
                 txt_codeName.Text = sSuname
             End If
         End If

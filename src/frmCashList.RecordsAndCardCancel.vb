@@ -75,8 +75,6 @@ Partial Public Class frmCashList
 		Dim CancelMoney As Double
 	End Structure
 
-	Private Delegate Sub RefArgAction(Of T)(ByRef arg As T)
-
 	''' <summary>
 	''' Adds a day's sums into the running total.
 	''' </summary>
@@ -98,25 +96,25 @@ Partial Public Class frmCashList
 
 		Dim sjumin As String
 		Dim sOkymd As String
-		Dim nNumber As Integer
+		Dim nCancel As Integer
 		Dim sPrevAuthNum As String
 		Dim sAuthNum As String = "" '승인번호
 		Dim sOkDate As String = "" '승인일자
-		Dim sOkTime As String = "" '승인시간
-		Dim sMessage As String
+		Dim sResCode As String = "" '응답코드
+		Dim sSql As String
 		Dim sCancel As String = ""
-		Dim dtBlank As CashRecord = New CashRecord
+		Dim cancelR As CashRecord = New CashRecord
 
-		Dim cashR As CashRecord = New CashRecord
+		Dim cashR As CashRecord
 
-		Dim oCardAuth As clsCashAuth
+		Dim oCashAuth As clsCashAuth
 
 		cashR = CType(spr_Cashlist3.Sheets(nSheet).Rows(Row).Tag, CashRecord)
 
 		If IsNumeric(Trim(cashR.Number)) Then
 			If cashR.Cancel <> "0" Then
-				dtBlank = cashR
-				With dtBlank
+				cancelR = cashR
+				With cancelR
 					'취소일 경우
 					Select Case Trim(cashR.Cancel)
 						Case "2" : sCancel = "1"
@@ -133,10 +131,10 @@ Partial Public Class frmCashList
 					If Trim(sjumin) <> "" Then
 						sPrevAuthNum = .AuthNum
 						sOkymd = .Okymd
-						' nNumber is passed only to the 이노뱅크 cancel.
-						nNumber = 1
+						' nCancel is passed only to the 이노뱅크 cancel.
+						nCancel = 1
 
-						oCardAuth = New clsCashAuth
+						oCashAuth = New clsCashAuth
 
 
 						'####################################################
@@ -145,9 +143,9 @@ Partial Public Class frmCashList
 						Dim sErrMsg As String = Nothing
 						Select Case .VanGu
 							Case "4" '### 한국사이버결제 ###
-								bSuccess = oCardAuth.KOCESCashAuthCancel("2", .Saup, sjumin, .Kumak, .Vat, .Svckumak, sAuthNum, sOkDate, sOkTime, .Etc3, .Etc4, True, sPrevAuthNum, sOkymd, sCancel, sErrMsg)
+								bSuccess = oCashAuth.KOCESCashAuthCancel("2", .Saup, sjumin, .Kumak, .Vat, .Svckumak, sAuthNum, sOkDate, sResCode, .Etc3, .Etc4, True, sPrevAuthNum, sOkymd, sCancel, sErrMsg)
 							Case "2" '### 이노뱅크 ###
-								bSuccess = oCardAuth.ITInTCashCancel(.Saup, "", sjumin, .Kumak, nNumber, .Vat, .Svckumak, sAuthNum, sOkDate, sOkTime, .Etc3, .Etc4, sPrevAuthNum, sOkymd, True, sCancel, sErrMsg)
+								bSuccess = oCashAuth.ITInTCashCancel(.Saup, "", sjumin, .Kumak, nCancel, .Vat, .Svckumak, sAuthNum, sOkDate, sResCode, .Etc3, .Etc4, sPrevAuthNum, sOkymd, True, sCancel, sErrMsg)
 						End Select
 						'####################################################
 
@@ -171,49 +169,49 @@ Partial Public Class frmCashList
 							.Allot = "1"
 
 							'취소 성공로그 저장
-							sMessage = " REPLACE INTO cash "
-							sMessage = sMessage & vbNewLine & " ( ca_gubun, ca_ymd, ca_number, ca_cancel, ca_sunapgu, ca_saup, ca_weibgu, ca_chart, ca_yuhyung, ca_jinchal, ca_suname, ca_jumin, ca_cash, "
-							sMessage = sMessage & vbNewLine & " ca_okymd, ca_authnum, ca_kumak, ca_vat, ca_svckumak, ca_cardno, ca_endterm, ca_allot, ca_cardpass, ca_prevauthnum, ca_prevokymd, ca_ptcardcd, "
-							sMessage = sMessage & vbNewLine & " ca_ptcardno, ca_username, ca_etc1, ca_etc2, ca_etc3, ca_etc4, ca_etc5, ca_vangu, ca_enctype ) "
-							sMessage = sMessage & vbNewLine & " VALUES ( "
-							sMessage = sMessage & vbNewLine & " '0', '" & SqlText(.Ymd) & "', " & .Number & ", '1', '" & SqlText(.Sunapgu) & "', '" & SqlText(.Saup) & "', '" & SqlText(.Weibgu) & "', '" & SqlText(.Chart) & "', "
-							sMessage = sMessage & vbNewLine & " '" & SqlText(.Yuhyung) & "', '" & SqlText(.Jinchal) & "', '" & SqlText(.Suname) & "', " & Encryptsql(.Jumin) & ", " & .Cash & ", '" & SqlText(.Okymd) & "', "
-							sMessage = sMessage & vbNewLine & " '" & SqlText(.AuthNum) & "', " & .Kumak & ", " & .Vat & ", " & .Svckumak & ", '', '', '" & SqlText(.Allot) & "', '', '" & SqlText(.PrevAuthnum) & "', '" & SqlText(.PreOkymd) & "', "
-							sMessage = sMessage & vbNewLine & " '', '', '" & SqlText(cUsrR.ID) & "', '" & SqlText(.Etc1) & "', '" & SqlText(.Etc2) & "', '" & SqlText(.Etc3) & "', '" & SqlText(.Etc4) & "', '" & SqlText(.Etc5) & "', "
-							sMessage = sMessage & vbNewLine & " '" & SqlText(.VanGu) & "', '" & SqlText(.EncType) & "'  ) "
-							My_EXECUTE(myCon, sMessage, "")
+							sSql = " REPLACE INTO cash "
+							sSql = sSql & vbNewLine & " ( ca_gubun, ca_ymd, ca_number, ca_cancel, ca_sunapgu, ca_saup, ca_weibgu, ca_chart, ca_yuhyung, ca_jinchal, ca_suname, ca_jumin, ca_cash, "
+							sSql = sSql & vbNewLine & " ca_okymd, ca_authnum, ca_kumak, ca_vat, ca_svckumak, ca_cardno, ca_endterm, ca_allot, ca_cardpass, ca_prevauthnum, ca_prevokymd, ca_ptcardcd, "
+							sSql = sSql & vbNewLine & " ca_ptcardno, ca_username, ca_etc1, ca_etc2, ca_etc3, ca_etc4, ca_etc5, ca_vangu, ca_enctype ) "
+							sSql = sSql & vbNewLine & " VALUES ( "
+							sSql = sSql & vbNewLine & " '0', '" & SqlText(.Ymd) & "', " & .Number & ", '1', '" & SqlText(.Sunapgu) & "', '" & SqlText(.Saup) & "', '" & SqlText(.Weibgu) & "', '" & SqlText(.Chart) & "', "
+							sSql = sSql & vbNewLine & " '" & SqlText(.Yuhyung) & "', '" & SqlText(.Jinchal) & "', '" & SqlText(.Suname) & "', " & Encryptsql(.Jumin) & ", " & .Cash & ", '" & SqlText(.Okymd) & "', "
+							sSql = sSql & vbNewLine & " '" & SqlText(.AuthNum) & "', " & .Kumak & ", " & .Vat & ", " & .Svckumak & ", '', '', '" & SqlText(.Allot) & "', '', '" & SqlText(.PrevAuthnum) & "', '" & SqlText(.PreOkymd) & "', "
+							sSql = sSql & vbNewLine & " '', '', '" & SqlText(cUsrR.ID) & "', '" & SqlText(.Etc1) & "', '" & SqlText(.Etc2) & "', '" & SqlText(.Etc3) & "', '" & SqlText(.Etc4) & "', '" & SqlText(.Etc5) & "', "
+							sSql = sSql & vbNewLine & " '" & SqlText(.VanGu) & "', '" & SqlText(.EncType) & "'  ) "
+							My_EXECUTE(myCon, sSql, "")
 
 							'취소로 업데이트
-							sMessage = " UPDATE cash SET "
-							' This tests cashR, not the With copy: dtBlank is a separate structure
+							sSql = " UPDATE cash SET "
+							' This tests cashR, not the With copy: cancelR is a separate structure
 							' value, so cashR.VanGu still holds the stored blank, and ca_vangu is
 							' written only for rows that had none.
-							If Trim(cashR.VanGu) = "" Then sMessage = sMessage & vbNewLine & " ca_vangu = '" & SqlText(.VanGu) & "', "
-							sMessage = sMessage & vbNewLine & " ca_allot = '" & SqlText(.Allot) & "', "
-							sMessage = sMessage & vbNewLine & " ca_cancel = '2' "
-							sMessage = sMessage & vbNewLine & " WHERE ca_gubun = '0'"
-							sMessage = sMessage & vbNewLine & " AND ca_number = " & .Number & " "
-							sMessage = sMessage & vbNewLine & " AND ca_saup = '" & SqlText(.Saup) & "' "
-							sMessage = sMessage & vbNewLine & " AND ca_chart = '" & SqlText(.Chart) & "' "
-							sMessage = sMessage & vbNewLine & " AND ca_weibgu = '" & SqlText(.Weibgu) & "' "
-							sMessage = sMessage & vbNewLine & " AND ca_yuhyung = '" & SqlText(.Yuhyung) & "' "
-							sMessage = sMessage & vbNewLine & " AND ca_ymd = '" & SqlText(.Ymd) & "' "
+							If Trim(cashR.VanGu) = "" Then sSql = sSql & vbNewLine & " ca_vangu = '" & SqlText(.VanGu) & "', "
+							sSql = sSql & vbNewLine & " ca_allot = '" & SqlText(.Allot) & "', "
+							sSql = sSql & vbNewLine & " ca_cancel = '2' "
+							sSql = sSql & vbNewLine & " WHERE ca_gubun = '0'"
+							sSql = sSql & vbNewLine & " AND ca_number = " & .Number & " "
+							sSql = sSql & vbNewLine & " AND ca_saup = '" & SqlText(.Saup) & "' "
+							sSql = sSql & vbNewLine & " AND ca_chart = '" & SqlText(.Chart) & "' "
+							sSql = sSql & vbNewLine & " AND ca_weibgu = '" & SqlText(.Weibgu) & "' "
+							sSql = sSql & vbNewLine & " AND ca_yuhyung = '" & SqlText(.Yuhyung) & "' "
+							sSql = sSql & vbNewLine & " AND ca_ymd = '" & SqlText(.Ymd) & "' "
 							' PrevAuthnum now holds the original approval number, so this matches
 							' the original row, not the new cancel row.
-							sMessage = sMessage & vbNewLine & " AND ca_authnum = '" & SqlText(.PrevAuthnum) & "' "
-							My_EXECUTE(myCon, sMessage, "")
+							sSql = sSql & vbNewLine & " AND ca_authnum = '" & SqlText(.PrevAuthnum) & "' "
+							My_EXECUTE(myCon, sSql, "")
 
 							'### 수정DB 저장(로그남기기) ###
-							sMessage = " REPLACE INTO cashlog "
-							sMessage = sMessage & vbNewLine & " ( ca_van, ca_gubun, ca_ymd, ca_number, ca_cancel, ca_sunapgu, ca_saup, ca_weibgu, ca_chart, ca_yuhyung, ca_jinchal, ca_suname, ca_jumin, "
-							sMessage = sMessage & vbNewLine & " ca_cash, ca_okymd, ca_authnum, ca_kumak, ca_vat, ca_svckumak, ca_cardno, ca_endterm, ca_allot, ca_cardpass, ca_prevauthnum, ca_prevokymd, "
-							sMessage = sMessage & vbNewLine & " ca_ptcardcd, ca_ptcardno, ca_username, ca_etc1, ca_etc2, ca_etc3, ca_etc4, ca_etc5, ca_sysdate, ca_comname, ca_enctype ) "
-							sMessage = sMessage & vbNewLine & " VALUES ( "
-							sMessage = sMessage & vbNewLine & " '" & SqlText(.VanGu) & "', '0', '" & SqlText(.Ymd) & "', " & .Number & ", '1', '" & SqlText(.Sunapgu) & "', '" & SqlText(.Saup) & "', '" & SqlText(.Weibgu) & "', "
-							sMessage = sMessage & vbNewLine & " '" & SqlText(.Chart) & "', '" & SqlText(.Yuhyung) & "', '" & SqlText(.Jinchal) & "', '" & SqlText(.Suname) & "', " & Encryptsql(sjumin) & ", " & .Cash & ", '" & SqlText(.Okymd) & "', "
-							sMessage = sMessage & vbNewLine & " '" & SqlText(.AuthNum) & "', " & .Kumak & ", " & .Vat & ", " & .Svckumak & ", '', '', '" & SqlText(.Allot) & "', '', '" & SqlText(.PrevAuthnum) & "', '" & SqlText(.PreOkymd) & "', '', '', "
-							sMessage = sMessage & vbNewLine & " '" & SqlText(cUsrR.ID) & "', '" & SqlText(.Etc1) & "', '" & SqlText(.Etc2) & "', '" & SqlText(.Etc3) & "', '" & SqlText(.Etc4) & "', '" & SqlText(.Etc5) & "', DATE_FORMAT(NOW(), '%Y%m%d%H%i%S'), '" & SqlText(COMNAME) & "', '" & SqlText(.EncType) & "' ) "
-							My_EXECUTE(myCon, sMessage, "")
+							sSql = " REPLACE INTO cashlog "
+							sSql = sSql & vbNewLine & " ( ca_van, ca_gubun, ca_ymd, ca_number, ca_cancel, ca_sunapgu, ca_saup, ca_weibgu, ca_chart, ca_yuhyung, ca_jinchal, ca_suname, ca_jumin, "
+							sSql = sSql & vbNewLine & " ca_cash, ca_okymd, ca_authnum, ca_kumak, ca_vat, ca_svckumak, ca_cardno, ca_endterm, ca_allot, ca_cardpass, ca_prevauthnum, ca_prevokymd, "
+							sSql = sSql & vbNewLine & " ca_ptcardcd, ca_ptcardno, ca_username, ca_etc1, ca_etc2, ca_etc3, ca_etc4, ca_etc5, ca_sysdate, ca_comname, ca_enctype ) "
+							sSql = sSql & vbNewLine & " VALUES ( "
+							sSql = sSql & vbNewLine & " '" & SqlText(.VanGu) & "', '0', '" & SqlText(.Ymd) & "', " & .Number & ", '1', '" & SqlText(.Sunapgu) & "', '" & SqlText(.Saup) & "', '" & SqlText(.Weibgu) & "', "
+							sSql = sSql & vbNewLine & " '" & SqlText(.Chart) & "', '" & SqlText(.Yuhyung) & "', '" & SqlText(.Jinchal) & "', '" & SqlText(.Suname) & "', " & Encryptsql(sjumin) & ", " & .Cash & ", '" & SqlText(.Okymd) & "', "
+							sSql = sSql & vbNewLine & " '" & SqlText(.AuthNum) & "', " & .Kumak & ", " & .Vat & ", " & .Svckumak & ", '', '', '" & SqlText(.Allot) & "', '', '" & SqlText(.PrevAuthnum) & "', '" & SqlText(.PreOkymd) & "', '', '', "
+							sSql = sSql & vbNewLine & " '" & SqlText(cUsrR.ID) & "', '" & SqlText(.Etc1) & "', '" & SqlText(.Etc2) & "', '" & SqlText(.Etc3) & "', '" & SqlText(.Etc4) & "', '" & SqlText(.Etc5) & "', DATE_FORMAT(NOW(), '%Y%m%d%H%i%S'), '" & SqlText(COMNAME) & "', '" & SqlText(.EncType) & "' ) "
+							My_EXECUTE(myCon, sSql, "")
 						End If
 					End If
 				End With
@@ -288,7 +286,7 @@ Partial Public Class frmCashList
 		Dim snR As snRecord = New snRecord
 		Dim snROld As snRecord
 		Dim sTable As String
-		Dim bProcureUpdated As Boolean = False
+		Dim bCancelled As Boolean = False
 		Dim sQuery As String
 		Dim recordSet As DataTable
 		Dim sChart As String
@@ -340,9 +338,9 @@ Partial Public Class frmCashList
 						' Any answer but No goes ahead. DefaultButton2 makes No the Enter key
 						' choice.
 						If MsgBox(" 카드 승인내역을 취소하시겠습니까?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "한 결 정 보 (주)") <> MsgBoxResult.No Then
-							bProcureUpdated = cardAuthCancel(snR, sTable, False)
+							bCancelled = cardAuthCancel(snR, sTable, False)
 
-							If bProcureUpdated Then
+							If bCancelled Then
 								snROld = snR
 								' The cancelled card amount is moved into cash and card is set to
 								' zero. The old and new records are then passed to the update.
@@ -372,9 +370,9 @@ Partial Public Class frmCashList
 		' Blank details on the payment record fall back to the settings for the site.
 		If Trim(osnR.Daepyo) = "" Then shospitalDaepyo = Trim(WKSREC(CInt(osnR.Saup)).Daepyo)
 		Dim shospitalTel As String = Trim(WKSREC(CInt(osnR.Saup)).TelNo)
-		Dim shospitalAdress As String = Trim(osnR.Juso)
-		If Trim(osnR.Juso) = "" Then shospitalAdress = Trim(WKSREC(CInt(osnR.Saup)).Address)
-		Dim scardcomapanyNm As String = Trim(osnR.cardR.cardNm)
+		Dim shospitalAddress As String = Trim(osnR.Juso)
+		If Trim(osnR.Juso) = "" Then shospitalAddress = Trim(WKSREC(CInt(osnR.Saup)).Address)
+		Dim scardcompanyNm As String = Trim(osnR.cardR.cardNm)
 		Dim scardnum As String = juminAsterisk(osnR.cardR.cardNO)
 		Dim sCancelDate As String = osnR.Pymd
 		Dim sHalbu As String = "일시불"
@@ -391,7 +389,7 @@ Partial Public Class frmCashList
 
 		Dim rollPrt = DllReflection("pelnodexKioskRollPrtNew.dll", "clsKioskRollPrt")
 
-		rollPrt.CardCancelRollSet(shospitalName, shospitalSaupNo, shospitalDaepyo, shospitalTel, shospitalAdress, scardcomapanyNm, scardnum, sCancelDate, sHalbu, scancelCash, scancelHwang, scardgumaekcash, sauthnum, COMNAME)
+		rollPrt.CardCancelRollSet(shospitalName, shospitalSaupNo, shospitalDaepyo, shospitalTel, shospitalAddress, scardcompanyNm, scardnum, sCancelDate, sHalbu, scancelCash, scancelHwang, scardgumaekcash, sauthnum, COMNAME)
 
 	End Sub
 

@@ -29,7 +29,7 @@ Partial Public Class frmCashList
         myMargin.Bottom = 10
         PrintInfo.PrintType = FarPoint.Win.Spread.PrintType.All
         PrintInfo.Orientation = FarPoint.Win.Spread.PrintOrientation.Landscape
-        PrintInfo.ShowRowHeader = CType(2, FarPoint.Win.Spread.PrintHeader)
+        PrintInfo.ShowRowHeader = FarPoint.Win.Spread.PrintHeader.Hide
         PrintInfo.UseSmartPrint = True
         PrintInfo.ShowGrid = True
         PrintInfo.ShowShadows = False
