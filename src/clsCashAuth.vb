@@ -307,13 +307,13 @@ Public Class clsCashAuth
         Dim KSRec As New KSNETCashRes
 
         Dim CashStr As String
-        Dim strAuthNum As String
+        Dim strMsgNum As String
         Dim strAuthYmd As String
         Dim resMsg As String
         Dim Res As Integer
 
         strAuthYmd = ""
-        strAuthNum = ""
+        strMsgNum = ""
         ITInTLayout.Gubun = "bq"
         ITInTLayout.Site = "XXXXXXXXXX"
         ITInTLayout.SiteInfo = "EMR_CASH"
@@ -470,7 +470,7 @@ Public Class clsCashAuth
                 AuthYmd = "20" + strAuthYmd + "00"
                 AuthNum = System.Text.Encoding.Default.GetString(KSRec.AuNo)
                 resMsg = Trim(System.Text.Encoding.Default.GetString(KSRec.Message1))
-                strAuthNum = Trim(System.Text.Encoding.Default.GetString(KSRec.MsgNum))
+                strMsgNum = Trim(System.Text.Encoding.Default.GetString(KSRec.MsgNum))
 
                 ' Once Res is past the listed failures, success depends only on whether the
                 ' approval number from the reply is numeric.
