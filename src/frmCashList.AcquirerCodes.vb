@@ -6,10 +6,10 @@ Partial Public Class frmCashList
     ''' inverse of MediAcquireCD, so that a name turned into a code and back comes out unchanged,
     ''' e.g. "국민" -&gt; "02" -&gt; "국민".
     ''' </summary>
-    Private Function NumtoMediAcd(ByVal number As String) As Object
+    Private Function NumtoMediAcd(ByVal name As String) As Object
         ' The name must match a case exactly. Text with extra spaces or different spelling falls
         ' through to the empty string.
-        Select Case number
+        Select Case name
             Case "비씨"
                 NumtoMediAcd = "01"
             Case "국민"

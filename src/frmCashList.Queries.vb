@@ -159,7 +159,7 @@ Partial Public Class frmCashList
         Dim SYY As String = Strings.Left(dt_pSYmd.Text, 4)
         Dim EYY As String = Strings.Left(dt_pEYmd.Text, 4)
 
-        Dim SYYMM As Integer
+        Dim YY As Integer
         Dim SYMD As String = Replace(dt_pSYmd.Text, "-", "")
         Dim EYMD As String = Replace(dt_pEYmd.Text, "-", "")
 
@@ -185,8 +185,8 @@ Partial Public Class frmCashList
                     End If
                 Else
                     ' SYY is text, so VB converts it to a number before adding. The loop stops when
-                    ' SYYMM reaches or passes EYY, so a start year after the end year ends it too.
-                    SYYMM = SYY + 1
+                    ' YY reaches or passes EYY, so a start year after the end year ends it too.
+                    YY = SYY + 1
                     ' The first branch reads the start-year table. For example, a range spanning
                     ' three years reads the start-year table here, then the next two years in the
                     ' loop below.
@@ -211,7 +211,7 @@ Partial Public Class frmCashList
                         ' start and end year tables hold days outside the range.
                         MediCardSql = MediCardSql & String.Format(" UNION ALL
 						  select a.sn_ymd, a.sn_number, a.sn_weibgu, a.sn_chart, a.sn_yuhyung, a.sn_suname, b.mh_aprvno, b.mh_aprvymd, b.mh_aprvamt,
-						  a.sn_saup, a.sn_jinchal, b.mh_acquirecd, b.mh_aprvcancel, b.mh_payid, b.mh_snauto from sn{0} a, medisunap b WHERE sn_auto = mh_snauto ", SYYMM)
+						  a.sn_saup, a.sn_jinchal, b.mh_acquirecd, b.mh_aprvcancel, b.mh_payid, b.mh_snauto from sn{0} a, medisunap b WHERE sn_auto = mh_snauto ", YY)
                         If Trim(cmb_MHcardName.Text) <> "" Then
                             MediCardSql = MediCardSql & String.Format("AND mh_acquirecd = '{0}' ", NumtoMediAcd(Trim(cmb_MHcardName.Text)))
                         End If
@@ -224,8 +224,8 @@ Partial Public Class frmCashList
                             MediCardSql = MediCardSql & String.Format(" AND mh_aprvymd >= '{0}' AND mh_aprvymd <= '{1}' ", SYMD, EYMD)
                         End If
 
-                        If SYYMM >= EYY Then Exit Do
-                        SYYMM = SYYMM + 1
+                        If YY >= EYY Then Exit Do
+                        YY = YY + 1
                     Loop
                 End If
                 ' An ORDER BY placed after the last UNION branch sorts the combined rows of all
